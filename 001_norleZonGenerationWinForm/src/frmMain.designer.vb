@@ -1,0 +1,56 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bottomSandBarDock As TD.SandBar.ToolBarContainer
+    Friend WithEvents topSandBarDock As TD.SandBar.ToolBarContainer
+    Friend WithEvents mnuFile As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuFileNew As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuFileOpen As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuFileClose As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuFileSave As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuFileSaveAs As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuFileExit As TD.SandBar.MenuButtonItem
+    Friend WithEvents MenuItem1 As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuFormatProperNaming As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuDatabase As TD.SandBar.MenuBarItem
+    Friend WithEvents MenuItem8 As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuHelp As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuHelpHelp As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuHelpProblem As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuHelpFeature As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuHelpAbout As TD.SandBar.MenuButtonItem
+    Friend WithEvents timerAnalyze As System.Windows.Forms.Timer
+    Friend WithEvents timerGenerate As System.Windows.Forms.Timer
+    Friend WithEvents tvwDatabase As System.Windows.Forms.TreeView
+    Friend WithEvents btnSave As TD.SandBar.ButtonItem
+    Friend WithEvents btnUpdate As TD.SandBar.ButtonItem
+    Friend WithEvents btnBuild As TD.SandBar.ButtonItem
+    Friend WithEvents mnuView As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuViewServerExplorer As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuDatabaseRefresh As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuDatabaseChangeConnection As TD.SandBar.MenuButtonItem
+    Friend WithEvents btnStop As TD.SandBar.ButtonItem
+    Friend WithEvents mnuMain As TD.SandBar.MenuBar
+    Friend WithEvents mnuDatabaseStop As TD.SandBar.MenuButtonItem
+    Friend WithEvents panelProgress As System.Windows.Forms.Panel
+    Friend WithEvents imgToolbarXP As System.Windows.Forms.ImageList
+    Friend WithEvents imgToolbar256 As System.Windows.Forms.ImageList
+    Friend WithEvents imgMenu256 As System.Windows.Forms.ImageList
+    Friend WithEvents mnuViewErrors As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuViewWarnings As TD.SandBar.MenuButtonItem
+    Friend WithEvents btnPause As TD.SandBar.ButtonItem
+    Friend WithEvents mnuDatabasePause As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuProject As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuProjectGenerate As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuProjectStop As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuProjectPause As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuProjectProperties As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuTable As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuTableGenerate As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuTableProperties As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuColumn As TD.SandBar.ContextMenuBarItem
+    Friend WithEvents mnuColumnProperties As TD.SandBar.MenuButtonItem
+    Friend WithEvents conDatabase As TD.SandBar.ContextMenuBarItem
+    Friend WithEvents conDatabaseRefresh As TD.SandBar.MenuButtonItem
+    Friend WithEvents conDatabaseChangeConnection As TD.SandBar.MenuButtonItem
+End Class

@@ -1,0 +1,63 @@
+using System;
+using System.Collections;
+using System.IO;
+using System.Xml.Serialization;
+using System.Windows.Forms;
+
+namespace norleZo.nSafe {
+	[Serializable]
+	public class History : ArrayList {
+		static string path = Application.StartupPath;
+
+		public History() {}
+
+		internal void Save() {
+			Serialize();
+		}
+
+		internal void Serialize() {
+			Stream s = File.OpenWrite(path+@"\"+"nSafeHistory.xml");
+			if (s != null) {
+				XmlSerializer ser = new XmlSerializer(this.GetType(), new XmlRootAttribute("nSafeHistory"));
+				ser.Serialize(s, this);
+				s.Close();
+			}
+		}
+
+		internal static History Open() {
+			History History = new History();
+
+			try {
+				Stream s = File.OpenRead(path+@"\"+"nSafeHistory.xml");
+				if (s != null) {
+					XmlSerializer ser = new XmlSerializer(new History().GetType(), new XmlRootAttribute("nSafeHistory"));
+					History = (History)ser.Deserialize(s);
+					s.Close();
+				}
+			} catch {}
+
+			return History;
+		}
+
+		public int Add(HistoryDatabase item) {
+			if (IndexOf(item) == -1) {
+				return base.Add(item);
+			}
+			return -1;
+		}
+
+		public HistoryDatabase Item(int index) {
+			return (HistoryDatabase)this[index];
+		}
+	}
+
+	[Serializable]
+	public class HistoryDatabase {
+		public string Source;
+		public string Name;
+		public string Password;
+		public string Username;
+
+		public HistoryDatabase() {}
+	}
+}
