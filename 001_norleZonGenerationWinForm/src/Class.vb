@@ -10,7 +10,7 @@ Public Class Tables
         Return MyBase.Add(item)
     End Function
 
-    Public ReadOnly Property Item(ByVal name As String) As Table
+    Default Public Overloads ReadOnly Property Item(ByVal name As String) As Table
         Get
             For Each table As Table In Me
                 ' Matching ignores case and returns the first match; if nothing matches, the
@@ -223,6 +223,15 @@ Public Class DatabaseProject
     End Sub
 
     Public Sub Close()
+        Try
+            If ProjectSrc <> "\" And IsChanged Then
+                Dim sw As New StreamWriter(ProjectSrc)
+                sw.Write(Content)
+                sw.Close()
+            End If
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Public Shadows ReadOnly Property ProjectSrc() As String

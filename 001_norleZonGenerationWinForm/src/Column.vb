@@ -2,7 +2,6 @@ Option Strict Off
 Imports System.Text.RegularExpressions
 Imports System.Data.SqlClient
 Imports System.Data.SqlDbType
-Imports nSafe
 
 ''' <summary>
 ''' Describes one table column as read from the database and renders the generated business-layer

@@ -11,7 +11,7 @@ Public Class Columns
     ''' Matches names case-insensitively and returns the first hit, or Nothing when no column
     ''' matches.
     ''' </summary>
-    Public Default ReadOnly Property Item(ByVal name As String) As Column
+    Default Public Overloads ReadOnly Property Item(ByVal name As String) As Column
         Get
             Dim I As Column
             For Each I In Me

@@ -374,10 +374,10 @@ Public Class Database
                     ' other searchable columns. For example, with "a", "b" and "c" this gives "a,
                     ' b, c".
                     pSearchParameters = pPrimary
-                    If Not pSearchParameters = "" Then pSearchParameters = pSearchParameters & ", "
+                    If Not pSearchParameters = "" And Not pIndexed = "" Then pSearchParameters = pSearchParameters & ", "
                     pSearchParameters = pSearchParameters & pIndexed
 
-                    If Not pSearchParameters = "" And Not pIndexed = "" Then pSearchParameters = pSearchParameters & ", "
+                    If Not pSearchParameters = "" And Not pSearchList = "" Then pSearchParameters = pSearchParameters & ", "
                     pSearchParameters = pSearchParameters & pSearchList
 
                     ' An existing collection file is checked out first. Search parameters and the

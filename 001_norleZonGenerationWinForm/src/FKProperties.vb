@@ -1,5 +1,4 @@
 Imports System.Design
-Imports SandDock
 
 
 Imports System.Windows.Forms.Design

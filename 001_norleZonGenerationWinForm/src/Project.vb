@@ -73,6 +73,8 @@ Public Class Project
             Return False
         End Get
         Set(ByVal Value As Boolean)
+            _IsChanged = Value
+            Database.IsChanged = Value
         End Set
     End Property
 
@@ -310,10 +312,10 @@ Public Class Project
 
         ' Doubling apostrophes keeps the name inside the quoted literal of the procedure call.
         ' Doubling ] does the same for the bracketed identifier in the SELECT below.
-        Form.TableDetailsAdapter.SelectCommand.CommandText = "sp_MShelpcolumns '" & Replace(table.Name, "'", "''") & "', null, 'id', 1"
+        Form.TableDetailsAdapter.SelectCommand.CommandText = "sp_MShelpcolumns '" & Strings.Replace(table.Name, "'", "''") & "', null, 'id', 1"
         ' TOP 1 is enough because only the column schema of table.DataTable is used, later merged
         ' into the dataset schema in Generate.
-        Dim tableadapter As New SqlDataAdapter(New SqlCommand("SELECT TOP 1 * FROM [" & Replace(table.Name, "]", "]]") & "]"))
+        Dim tableadapter As New SqlDataAdapter(New SqlCommand("SELECT TOP 1 * FROM [" & Strings.Replace(table.Name, "]", "]]") & "]"))
         ' Shares the adapter's connection, which Analyze has already opened. Fill leaves an open
         ' connection open.
         tableadapter.SelectCommand.Connection = Form.TableDetailsAdapter.SelectCommand.Connection
@@ -393,7 +395,7 @@ Public Class Project
 
         ' 'both' returns keys where this table is on either side, so each relationship is seen
         ' from both tables. The branches below assign the roles.
-        Form.TableForeignKeysAdapter.SelectCommand.CommandText = "sp_MStablerefs '" & Replace(table.Name, "'", "''") & "', N'actualtables', N'both', NULL"
+        Form.TableForeignKeysAdapter.SelectCommand.CommandText = "sp_MStablerefs '" & Strings.Replace(table.Name, "'", "''") & "', N'actualtables', N'both', NULL"
         Form.TableForeignKeysAdapter.Fill(dsTableFKs, "TableFKs")
 
         Form.statusMessage.Text = "Analyzing " & Database.Catalog & "." & table.Name & " Foreign Keys"
@@ -487,7 +489,7 @@ Public Class Project
         Dim dr As DataRow
 
         Dim dsTableIXs As New DataSet
-        Form.TableIndexesAdapter.SelectCommand.CommandText = "sp_MShelpindex '" & Replace(Table.Name, "'", "''") & "', Null, 1"
+        Form.TableIndexesAdapter.SelectCommand.CommandText = "sp_MShelpindex '" & Strings.Replace(Table.Name, "'", "''") & "', Null, 1"
         Form.TableIndexesAdapter.Fill(dsTableIXs, "TableIXs")
 
         Form.statusMessage.Text = "Analyzing " & Database.Catalog & "." & Table.Name & " Indexes"
@@ -1320,7 +1322,7 @@ Public Class Project
                 ' Example: "C:\Out\Base\Sales.xsd" /d /l:vb /n:"Data.Base" /o:"C:\Out\Base".
                 ' Quotes are stripped from the namespace so they cannot end the quoted argument
                 ' early.
-                info.Arguments = """" & schemaFile & """ /d /l:vb /n:""" & Replace(DataNamespace, """", "") & ".Base""" & " /o:""" & outputPath & """"
+                info.Arguments = """" & schemaFile & """ /d /l:vb /n:""" & Strings.Replace(DataNamespace, """", "") & ".Base""" & " /o:""" & outputPath & """"
                 info.CreateNoWindow = True
                 info.RedirectStandardError = True
                 info.RedirectStandardInput = True

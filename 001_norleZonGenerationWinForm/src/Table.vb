@@ -954,9 +954,9 @@ Public Class Table
                     End If
                 Next
                 SearchParametersText = primarySearchKeyText
-                If SearchParametersText <> "" Then SearchParametersText = SearchParametersText & ", "
-                SearchParametersText = SearchParametersText & indexedSearchKeyText
                 If SearchParametersText <> "" And indexedSearchKeyText <> "" Then SearchParametersText = SearchParametersText & ", "
+                SearchParametersText = SearchParametersText & indexedSearchKeyText
+                If SearchParametersText <> "" And regularSearchKeyText <> "" Then SearchParametersText = SearchParametersText & ", "
                 SearchParametersText = SearchParametersText & regularSearchKeyText
             End If
 
@@ -1653,7 +1653,7 @@ Public Class Table
         Try
             ' Closing brackets in the name are doubled, as T-SQL requires inside [ ], e.g.
             ' Order]X becomes [Order]]X].
-            Dim command As New SqlClient.SqlCommand("SELECT TOP 1 * FROM [" & Replace(Me.Name, "]", "]]") & "]", connection)
+            Dim command As New SqlClient.SqlCommand("SELECT TOP 1 * FROM [" & Strings.Replace(Me.Name, "]", "]]") & "]", connection)
             Dim Counter As Int32
             Dim pkCounter As Integer
             Dim columnName As String

@@ -1,4 +1,4 @@
-<System.ComponentModel.DesignerGenerated()> _
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmAbout
     Inherits System.Windows.Forms.Form
 

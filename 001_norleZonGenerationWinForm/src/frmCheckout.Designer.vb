@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On 
 
-<System.ComponentModel.DesignerGenerated()> _
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCheckout
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
 #Region " Imports "
 
-Imports norleZo.nGeneration.WinForm.CodeGeneration
 
 Imports System.ComponentModel
 Imports System.Data.SqlClient

@@ -183,7 +183,10 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub StartHome()
-
+        Dim page As New DockControl
+        page.Text = "Start Page"
+        page.Tag = "Start Page"
+        Me.tabPages.AddDocument(page)
     End Sub
 #End Region
 
@@ -203,7 +206,7 @@ Partial Public Class frmMain
         If Application.StartupPath.IndexOf("\bin") > 0 Then
             IconSrc = Application.StartupPath.Substring(0, Application.StartupPath.IndexOf("\bin")) & "\Images\"
         Else
-            IconSrc = Application.StartupPath & "\Images\"
+            IconSrc = Path.Combine(Application.StartupPath, "Images") & Path.DirectorySeparatorChar
         End If
 
         Dim t As Thread

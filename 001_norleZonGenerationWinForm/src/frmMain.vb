@@ -95,6 +95,35 @@ Partial Public Class frmMain
         timerLoad.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Analyzes the current project's database on its own thread, so Stop and Pause can act on
+    ''' it; timerAnalyze rebuilds the tree once the project sets IsAnalyzed. The tree is being set
+    ''' up until then, so its check events change nothing. Refresh or not, the names already set
+    ''' are kept, because Analyze reuses the project's tables.
+    ''' </summary>
+    Public Sub Connect(ByVal refresh As Boolean)
+        Me.frmProjectView.CurrentProject.Form = Me
+        Me.IsAnalyzed = False
+        Me.SettingUpTree = True
+        Me.ProjectThread = New Thread(AddressOf Me.frmProjectView.CurrentProject.Analyze)
+        Me.ProjectThread.Start()
+        Me.timerAnalyze.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Generates the current project on its own thread with the build configuration chosen in
+    ''' the toolbar; timerGenerate hides the progress and shows the logs when it ends.
+    ''' </summary>
+    Public Sub Generate()
+        Me.frmProjectView.CurrentProject.Form = Me
+        Me.frmProjectView.CurrentProject.BuildConfiguration = Me.cboBuildConfig.ControlText
+        Me.IsGenerated = False
+        Me.panelProgress.Visible = True
+        Me.ProjectThread = New Thread(AddressOf Me.frmProjectView.CurrentProject.Generate)
+        Me.ProjectThread.Start()
+        Me.timerGenerate.Start()
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Managed components are released only on an explicit Dispose, not from the finalizer,

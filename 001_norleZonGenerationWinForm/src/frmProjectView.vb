@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Xml
 
-Partial Class frmProjectView
+Partial Public Class frmProjectView
 
     Friend Projects As Projects
     Friend XmlProject As XmlDocument
@@ -114,7 +114,7 @@ Partial Class frmProjectView
                     ' Only a root element named Solution with a Version attribute of 2 or less
                     ' is accepted. A non-numeric Version makes CInt throw, and the outer Catch
                     ' treats that as a failure.
-                    If (Not IsNothing(doc.DocumentElement.Attributes.Item("Version")) AndAlso CInt(doc.DocumentElement.Attributes.Item("Version").Value) <= 2 AndAlso doc.DocumentElement.Name = "Solution") Then
+                    If (Not IsNothing(doc.DocumentElement.Attributes("Version")) AndAlso CInt(doc.DocumentElement.Attributes("Version").Value) <= 2 AndAlso doc.DocumentElement.Name = "Solution") Then
                         Project.Open()
                         Try
                             Projects.Add(Project)
@@ -266,7 +266,7 @@ Partial Class frmProjectView
         Project.Save()
         ' The matching Solution element in Solutions.xml is found by the same position minus 2
         ' and renamed, so the list file stays in step with the solution file.
-        Projects.XmlProjects.GetElementsByTagName("Solution").Item(lvwProjects.SelectedItems(0).Index - 2).Attributes.Item("Name").Value = e.Label
+        Projects.XmlProjects.GetElementsByTagName("Solution").Item(lvwProjects.SelectedItems(0).Index - 2).Attributes("Name").Value = e.Label
         Projects.Save()
     End Sub
 

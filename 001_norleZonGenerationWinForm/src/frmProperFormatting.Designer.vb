@@ -1,6 +1,6 @@
 Option Strict On
 Option Explicit On 
-<System.ComponentModel.DesignerGenerated()> _
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmProperFormat
     Inherits System.Windows.Forms.Form
 

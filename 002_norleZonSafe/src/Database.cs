@@ -47,6 +47,7 @@ namespace norleZo.nSafe {
 		}
 
 		VSSDatabase OpenDatabase(string source, string username, string password) {
+			Close();
 			VSSDatabase vssDatabase = new VSSDatabase();
 			try {
 				if (!IsOpen) {
@@ -82,6 +83,7 @@ namespace norleZo.nSafe {
 					frmDatabase = null;
 					return OpenDatabase(source, username, password);
 				}
+				return null;
 			}
 			return vssDatabase;
 		}

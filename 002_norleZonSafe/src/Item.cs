@@ -174,7 +174,7 @@ namespace norleZo.nSafe
 		/// <param name="comment">Comment associated with the checkout.</param>
 		/// <param name="path">The working folder to check the item out to.</param>
 		/// <param name="flags">Flags that control the checkout.</param>
-		public bool Checkout(string comment, string path, Checkout flags)
+		public bool Checkout(string comment, string path, Enums.Checkout flags)
 		{
 			try
 			{
@@ -220,7 +220,7 @@ namespace norleZo.nSafe
 		/// folder and calls Checkout again. Returns false on an empty folder or when that checkout
 		/// throws. The edited comment is not returned to the caller.
 		/// </summary>
-		private bool AskCheckout(string comment, ref string path, Checkout flags)
+		private bool AskCheckout(string comment, ref string path, Enums.Checkout flags)
 		{
 			norleZo.nSafe.Forms.frmCheckout frmCO = new norleZo.nSafe.Forms.frmCheckout();
 			frmCO.Text = "Checkout " + vssItem.Name;
@@ -263,7 +263,7 @@ namespace norleZo.nSafe
 		/// </summary>
 		/// <param name="path">The working folder to check the item out to.</param>
 		/// <param name="flags">Flags that control the checkout.</param>
-		public bool Checkout(string path, Checkout flags)
+		public bool Checkout(string path, Enums.Checkout flags)
 		{
 			return this.Checkout("", path, flags);
 		}

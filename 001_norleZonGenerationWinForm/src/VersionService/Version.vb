@@ -22,8 +22,8 @@ Namespace VersionService
 		
 		Public Sub New()
 			MyBase.New
-			' Default endpoint; callers may set Url before calling to reach another server.
-			Me.Url = "http://www.vendor.example/Products/nGeneration/Services/Version.asmx"
+			' Default endpoint unless the .config's appSettings names another; callers may still set Url.
+			Me.Url = If(System.Configuration.ConfigurationManager.AppSettings("norleZo.nGeneration.WinForm.VersionService.Version"), "http://www.vendor.example/Products/nGeneration/Services/Version.asmx")
 		End Sub
 		
 		<System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/norleZo.Corporation.Web.UI.Help/Version/Compare", RequestNamespace:="http://tempuri.org/norleZo.Corporation.Web.UI.Help/Version", ResponseNamespace:="http://tempuri.org/norleZo.Corporation.Web.UI.Help/Version", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _

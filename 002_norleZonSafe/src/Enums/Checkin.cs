@@ -15,6 +15,6 @@ namespace norleZo.nSafe.Enums
 		/// Deletes the source file in the working folder after Checkin is finished. This deletion occurs whether or not the working folder
 		/// was set explicitly or by default when the item was checked out. 
 		/// </summary>
-		DeleteLocal = (1<<18),
+		DeleteLocal = (1<<19),
 	}
 }

@@ -1,0 +1,1 @@
+		// The parameterless constructor of the data class is used.

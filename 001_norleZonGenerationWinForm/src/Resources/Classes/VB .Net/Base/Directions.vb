@@ -1,0 +1,6 @@
+Namespace {0}.Base
+    Public Enum Directions
+        Ascending
+        Descending
+    End Enum
+End Namespace

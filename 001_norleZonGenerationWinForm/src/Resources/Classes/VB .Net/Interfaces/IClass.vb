@@ -1,0 +1,4 @@
+Namespace {0}
+    Public Interface IClass
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace {0}
+    Public Interface ICollection
+    End Interface
+End Namespace

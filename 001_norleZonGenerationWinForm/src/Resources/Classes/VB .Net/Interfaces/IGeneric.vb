@@ -1,0 +1,5 @@
+Namespace {0}
+    Public Interface {1}
+{2}
+    End Interface
+End Namespace

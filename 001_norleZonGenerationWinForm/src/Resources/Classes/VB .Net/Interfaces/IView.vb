@@ -1,0 +1,4 @@
+Namespace {0}
+    Public Interface IView
+    End Interface
+End Namespace

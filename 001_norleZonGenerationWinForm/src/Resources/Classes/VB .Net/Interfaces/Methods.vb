@@ -1,0 +1,1 @@
+        ' Methods every business class interface declares.

@@ -1,0 +1,1 @@
+        ' Members every business class interface declares.

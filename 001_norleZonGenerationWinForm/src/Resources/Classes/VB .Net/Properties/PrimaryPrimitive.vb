@@ -1,0 +1,10 @@
+        Public Property {0}() As {1}
+            Get
+                If IsDBNull(DataRow.Item("{2}")) Then Return Nothing
+                Return DataRow.Item("{2}")
+            End Get
+            Set (ByVal Value As {1})
+                DataRow.Item("{2}") = Value
+                IsDirty = True
+            End Set
+        End Property

@@ -1,0 +1,1 @@
+Namespace {0}.Queries

@@ -1,0 +1,1 @@
+        Public DataAdapter As New System.Data.SqlClient.SqlDataAdapter

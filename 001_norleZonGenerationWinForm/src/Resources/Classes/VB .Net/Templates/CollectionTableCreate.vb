@@ -1,0 +1,1 @@
+            ' {0} are linked to this row through {1} and {7}.

@@ -1,0 +1,1 @@
+        Public DataSet As System.Data.DataSet

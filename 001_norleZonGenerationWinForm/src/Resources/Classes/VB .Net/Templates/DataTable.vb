@@ -1,0 +1,1 @@
+        Public DataTable As System.Data.DataTable

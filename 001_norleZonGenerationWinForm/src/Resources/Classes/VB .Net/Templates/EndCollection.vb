@@ -1,0 +1,2 @@
+    End Class
+End Namespace

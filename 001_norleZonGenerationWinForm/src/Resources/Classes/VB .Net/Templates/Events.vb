@@ -1,0 +1,1 @@
+        Public Event Saved(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -1,0 +1,6 @@
+        Public Sub Reset()
+            DataTable.RejectChanges()
+            IsDirty = False
+            IsChanged = False
+        End Sub
+

@@ -1,0 +1,1 @@
+        ' Table detail: not used by the generated classes.

@@ -1,0 +1,1 @@
+        Public Transaction As System.Data.SqlClient.SqlTransaction

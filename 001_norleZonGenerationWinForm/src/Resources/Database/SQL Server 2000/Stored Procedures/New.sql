@@ -1,0 +1,14 @@
+if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[{1}]') and OBJECTPROPERTY(id, N'IsProcedure') = 1)
+	drop procedure [dbo].[{1}]
+GO
+
+CREATE PROCEDURE [dbo].[{1}]
+{2}
+AS
+{3}
+	INSERT INTO [{0}] ({4})
+	VALUES ({5})
+{7}
+	SELECT * FROM [{0}] WHERE {8}
+{6}
+GO

@@ -1,0 +1,10 @@
+if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[{0}]') and OBJECTPROPERTY(id, N'IsProcedure') = 1)
+	drop procedure [dbo].[{0}]
+GO
+
+CREATE PROCEDURE [dbo].[{0}]
+{1}
+AS
+	SELECT {6} FROM [{5}]
+	WHERE {2}
+GO

@@ -1,0 +1,84 @@
+''' <summary>
+''' Drives the program's windows on the test thread as a user would: a timer of the message loop
+''' finds the window that a modal call opened and acts on it.
+''' </summary>
+Public Module UI
+
+    ''' <summary>
+    ''' Calls act on the first visible open form that match accepts, from inside any modal loop.
+    ''' </summary>
+    Public Sub OnShown(ByVal match As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+        Dim timer As New Timer
+        timer.Interval = 100
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso match(f) Then
+                                           timer.Stop()
+                                           act(f)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message box with the button of that text and hands back its message.
+    ''' </summary>
+    Public Sub Answer(ByVal button As String, Optional ByVal said As List(Of String) = Nothing)
+        OnShown(Function(f) f.GetType().Name = "MessageBoxForm", _
+                Sub(f)
+                    If Not IsNothing(said) Then said.Add(MessageText(f))
+                    For Each c As Control In f.Controls
+                        If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = button Then CType(c, Button).PerformClick()
+                    Next
+                End Sub)
+    End Sub
+
+    Private Function MessageText(ByVal box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+    End Function
+
+    ''' <summary>
+    ''' Pumps messages until done() is True, or False after the timeout.
+    ''' </summary>
+    Public Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 30) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until done()
+            If Now > until Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Clicks a menu item of the form's menu bar, found by the texts along its menu path.
+    ''' </summary>
+    Public Sub ClickMenu(ByVal form As Form, ByVal ParamArray path() As String)
+        Dim items As ToolStripItemCollection = Strips(form).Find(Function(s) TypeOf s Is MenuStrip).Items
+        Dim item As ToolStripMenuItem = Nothing
+        For Each text As String In path
+            item = items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = text)
+            items = item.DropDownItems
+        Next
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the first toolbar button of that text anywhere on the form.
+    ''' </summary>
+    Public Sub ClickButton(ByVal form As Form, ByVal text As String)
+        Strips(form).SelectMany(Function(s) s.Items.OfType(Of ToolStripButton)).First(Function(b) b.Text = text).PerformClick()
+    End Sub
+
+    Private Function Strips(ByVal parent As Control) As List(Of ToolStrip)
+        Dim found As New List(Of ToolStrip)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is ToolStrip Then found.Add(CType(c, ToolStrip))
+            found.AddRange(Strips(c))
+        Next
+        Return found
+    End Function
+
+End Module
