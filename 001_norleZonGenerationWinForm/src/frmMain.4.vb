@@ -427,12 +427,12 @@ Partial Public Class frmMain
     End Function
 
     Private Sub mnuHelpProblem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpProblem.Activate
-        System.Diagnostics.Process.Start("http://groups.vendor.example")
+        Me.OpenDownloadLocation("http://groups.vendor.example")
 
     End Sub
 
     Private Sub mnuHelpFeature_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpFeature.Activate
-        System.Diagnostics.Process.Start("http://groups.vendor.example")
+        Me.OpenDownloadLocation("http://groups.vendor.example")
     End Sub
     Private Sub mnuHelpHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpHelp.Activate
 

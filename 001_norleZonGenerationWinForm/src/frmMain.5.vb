@@ -58,7 +58,12 @@ Partial Public Class frmMain
             (target.Scheme <> Uri.UriSchemeHttp AndAlso target.Scheme <> Uri.UriSchemeHttps) Then
             Throw New InvalidOperationException("The download location is not a web address.")
         End If
-        Process.Start(target.AbsoluteUri)
+        Try
+            Process.Start(target.AbsoluteUri)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono on Linux starts no web address by itself; the desktop's opener does.
+            Process.Start("xdg-open", target.AbsoluteUri)
+        End Try
     End Sub
 
     ''' <summary>

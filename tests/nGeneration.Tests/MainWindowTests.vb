@@ -5,18 +5,75 @@ Public Class MainWindowTests
 
     <Fact()> _
     Public Sub StartShowsTheMainWindowWithTheChooserOverIt()
-        Dim main As New frmMain
-        Dim chooser As Form = Nothing
-        UI.OnShown(Function(f) TypeOf f Is frmProjectView, Sub(f)
-                                                               chooser = f
-                                                               f.Close()
-                                                           End Sub)
-        main.Show()
-        Assert.True(UI.WaitFor(Function() Not IsNothing(chooser)))
+        Dim main As frmMain = UI.StartMain()
         Assert.Equal("Start Page", main.tabPages.Documents(0).Text)
         Assert.Equal("Error Log", main.dockErrors.Text)
         Assert.Equal("Message Log", main.dockMessages.Text)
         main.Close()
+    End Sub
+
+    <Fact()> _
+    Public Sub ViewErrorsAndWarningsShowTheirLogs()
+        Dim main As frmMain = UI.StartMain()
+        main.dockErrors.LayoutSystem.Collapsed = True
+        UI.ClickMenu(main, "View", "Errors")
+        Assert.False(main.dockErrors.LayoutSystem.Collapsed)
+        main.dockMessages.LayoutSystem.Collapsed = True
+        UI.ClickMenu(main, "View", "Warnings")
+        Assert.False(main.dockMessages.LayoutSystem.Collapsed)
+        main.Close()
+    End Sub
+
+    <Fact()> _
+    Public Sub HelpAboutOpensAndCloses()
+        Dim main As frmMain = UI.StartMain()
+        Dim about As Form = Nothing
+        UI.OnShown(Function(f) TypeOf f Is frmAbout, Sub(f)
+                                                         about = f
+                                                         f.Close()
+                                                     End Sub)
+        UI.ClickMenu(main, "&Help", "&About")
+        Assert.NotNull(about)
+        Assert.False(about.Visible)
+        main.Close()
+    End Sub
+
+    <Fact()> _
+    Public Sub ReportProblemAndRequestFeatureHandTheirPageToTheOpener()
+        Dim opener As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(opener)
+        File.WriteAllText(Path.Combine(opener, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opener & "/opened""" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(opener, "xdg-open")).WaitForExit()
+        Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", opener & ":" & path0)
+        Try
+            Dim main As frmMain = UI.StartMain()
+            UI.ClickMenu(main, "&Help", "Report Problem")
+            UI.ClickMenu(main, "&Help", "Request Feature")
+            Dim opened As String = Path.Combine(opener, "opened")
+            Assert.True(UI.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2))
+            Assert.All(File.ReadAllLines(opened), Sub(page) Assert.Equal("http://groups.vendor.example/", page))
+            main.Close()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path0)
+        End Try
+    End Sub
+
+    <Fact()> _
+    Public Sub ToolbarLayoutIsWrittenAtCloseAndReadAtTheNextStart()
+        Dim main As frmMain = UI.StartMain()
+        main.Close()
+        Dim layoutFile As String = Application.UserAppDataPath & "\..\ToolbarLayout.xml"
+        Dim layout As New Xml.XmlDocument
+        layout.Load(layoutFile)
+        Dim bar As Xml.XmlElement = CType(layout.SelectSingleNode("//*[@Guid='" & main.toolGenerate.Guid.ToString() & "']"), Xml.XmlElement)
+        bar.SetAttribute("Container", "Bottom")
+        layout.Save(layoutFile)
+
+        main = UI.StartMain()
+        Assert.Same(main.bottomSandBarDock, main.toolGenerate.Parent)
+        main.Close()
+        File.Delete(layoutFile)
     End Sub
 
 End Class

@@ -81,4 +81,19 @@ Public Module UI
         Return found
     End Function
 
+    ''' <summary>
+    ''' Starts the main window as Main does and closes the solution chooser that it opens.
+    ''' </summary>
+    Public Function StartMain() As frmMain
+        Dim main As New frmMain
+        Dim chooser As Form = Nothing
+        OnShown(Function(f) TypeOf f Is frmProjectView, Sub(f)
+                                                            chooser = f
+                                                            f.Close()
+                                                        End Sub)
+        main.Show()
+        Assert.True(WaitFor(Function() Not IsNothing(chooser)))
+        Return main
+    End Function
+
 End Module
