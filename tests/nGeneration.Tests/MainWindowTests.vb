@@ -40,23 +40,13 @@ Public Class MainWindowTests
 
     <Fact()> _
     Public Sub ReportProblemAndRequestFeatureHandTheirPageToTheOpener()
-        Dim opener As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-        Directory.CreateDirectory(opener)
-        File.WriteAllText(Path.Combine(opener, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opener & "/opened""" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(opener, "xdg-open")).WaitForExit()
-        Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", opener & ":" & path0)
-        Try
-            Dim main As frmMain = UI.StartMain()
-            UI.ClickMenu(main, "&Help", "Report Problem")
-            UI.ClickMenu(main, "&Help", "Request Feature")
-            Dim opened As String = Path.Combine(opener, "opened")
-            Assert.True(UI.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2))
-            Assert.All(File.ReadAllLines(opened), Sub(page) Assert.Equal("http://groups.vendor.example/", page))
-            main.Close()
-        Finally
-            Environment.SetEnvironmentVariable("PATH", path0)
-        End Try
+        Dim opened As String = UI.RecordOpener()
+        Dim main As frmMain = UI.StartMain()
+        UI.ClickMenu(main, "&Help", "Report Problem")
+        UI.ClickMenu(main, "&Help", "Request Feature")
+        Assert.True(UI.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2))
+        Assert.All(File.ReadAllLines(opened), Sub(page) Assert.Equal("http://groups.vendor.example/", page))
+        main.Close()
     End Sub
 
     <Fact()> _

@@ -96,4 +96,16 @@ Public Module UI
         Return main
     End Function
 
+    ''' <summary>
+    ''' Puts an xdg-open first on PATH that writes down the addresses it is handed; returns the file it writes.
+    ''' </summary>
+    Public Function RecordOpener() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & folder & "/opened""" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(folder, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Path.Combine(folder, "opened")
+    End Function
+
 End Module

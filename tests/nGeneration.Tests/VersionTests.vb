@@ -5,11 +5,20 @@
 Public Class VersionTests
     Implements IDisposable
 
-    Private ReadOnly Service As Process
+    Private Service As Process
 
-    Public Sub New()
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/VersionService/bin/Debug/net48/VersionService.exe")
-        Dim info As New ProcessStartInfo("mono", """" & exe & """ 8090")
+    ''' <summary>
+    ''' Starts the stand-in from a copy whose settings name that newest version.
+    ''' </summary>
+    Private Sub StartService(ByVal newest As String)
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(folder)
+        For Each file As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/VersionService/bin/Debug/net48"))
+            IO.File.Copy(file, Path.Combine(folder, Path.GetFileName(file)))
+        Next
+        Dim config As String = Path.Combine(folder, "VersionService.exe.config")
+        IO.File.WriteAllText(config, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(config), "(""NewestVersion"" value="")[^""]*", "${1}" & newest))
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(folder, "VersionService.exe") & """ 8090")
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         Me.Service = Process.Start(info)
@@ -17,12 +26,15 @@ Public Class VersionTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not Me.Service.HasExited Then Me.Service.Kill()
-        Me.Service.WaitForExit()
+        If Not IsNothing(Me.Service) Then
+            Me.Service.Kill()
+            Me.Service.WaitForExit()
+        End If
     End Sub
 
     <Fact()> _
     Public Sub CompareAnswersWhetherTheVersionIsTheNewestAndLocationWhereToGetIt()
+        Me.StartService(Application.ProductVersion)
         Dim version As New VersionService.Version
         Assert.Equal("http://127.0.0.1:8090/Version.asmx", version.Url)
         Assert.True(version.Compare(Application.ProductVersion))
@@ -32,6 +44,7 @@ Public Class VersionTests
 
     <Fact()> _
     Public Sub CheckForUpdateSaysTheNewestIsInstalled()
+        Me.StartService(Application.ProductVersion)
         Dim main As frmMain = UI.StartMain()
         Dim said As New List(Of String)
         UI.Answer("OK", said)
@@ -41,8 +54,24 @@ Public Class VersionTests
     End Sub
 
     <Fact()> _
+    Public Sub StartAndCheckForUpdateOfferTheDownloadOfANewerVersion()
+        Me.StartService("9.0.0.0")
+        Dim opened As String = UI.RecordOpener()
+        Dim said As New List(Of String)
+        UI.Answer("No", said)
+        Dim main As frmMain = UI.StartMain()
+        Assert.True(UI.WaitFor(Function() said.Count = 1))
+        UI.Answer("Yes", said)
+        UI.ClickMenu(main, "&Help", "Check For Update")
+        Assert.All(said, Sub(message) Assert.StartsWith("A new version of ", message))
+        Assert.Equal(2, said.Count)
+        Assert.True(UI.WaitFor(Function() File.Exists(opened)))
+        Assert.StartsWith("http://127.0.0.1:8090/", File.ReadAllText(opened))
+        main.Close()
+    End Sub
+
+    <Fact()> _
     Public Sub CheckForUpdateWithoutTheServiceTellsOfTheFirewall()
-        Me.Dispose()
         Dim main As frmMain = UI.StartMain()
         Dim said As New List(Of String)
         UI.Answer("OK", said)
