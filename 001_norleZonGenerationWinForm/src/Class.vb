@@ -137,6 +137,7 @@ Public Class DatabaseProject
         Try
             If ProjectSrc <> "" Then
                 Dim Found As Boolean = False
+                FolderLine = 0
 
                 Dim sr As New StreamReader(ProjectSrc)
                 Content = sr.ReadToEnd
@@ -213,7 +214,8 @@ Public Class DatabaseProject
                 Next
                 begin += "Script = """ & filename & """" & vbCrLf
 
-                Content = Content.Insert(oldFolderIndex, begin)
+                ' The script goes in as the folder's first line, after its header.
+                Content = Content.Insert(String.Join(vbCrLf, Lines, 0, FolderLine).Length + 2, begin)
 
                 IsChanged = True
             End If
@@ -236,7 +238,7 @@ Public Class DatabaseProject
 
     Public Shadows ReadOnly Property ProjectSrc() As String
         Get
-            If MyBase.ProjectSrc = "" Then MyBase.ProjectSrc = Project.Database.DatabaseProject
+            If MyBase.ProjectSrc = "" Or MyBase.ProjectSrc = "\" Then MyBase.ProjectSrc = Project.Database.DatabaseProject
             ' Falling back to "\" means the path is never empty.
             If MyBase.ProjectSrc = "" Then MyBase.ProjectSrc = "\"
             Return MyBase.ProjectSrc

@@ -152,8 +152,9 @@ Public Class Project
     Public Sub Analyze()
         If Database.Server <> "" And Database.Catalog <> "" Then
             Form.statusMessage.Text = "Connecting to " & Database.Server & "." & Database.Catalog
-            ' The connection timeout is given in seconds.
-            Form.sConn = New System.Text.StringBuilder("connection timeout=60000;data source=" & Database.Server & _
+            ' The connection timeout is given in seconds: a server that does not answer is retried
+            ' for a minute, then reported in the error log.
+            Form.sConn = New System.Text.StringBuilder("connection timeout=60;data source=" & Database.Server & _
                 ";initial catalog=" & Database.Catalog)
 
             If Database.AuthenticationMethod = "Windows" Then
@@ -700,7 +701,9 @@ Public Class Project
         xmldescription.InnerText = Description
         xmlDataName.Value = DataName
         xmlCreatedOn.Value = Me.CreatedOn
-        xmlUpdatedOn.Value = Now
+        ' Kept on the project too, so a saved solution no longer counts as never saved.
+        Me.UpdatedOn = Now
+        xmlUpdatedOn.Value = Me.UpdatedOn
         xmlID.Value = ID.ToString
         XMLRootNamespace.Value = RootNamespace
         xmlBuildConfiguration.Value = Me.BuildConfiguration
@@ -1138,6 +1141,7 @@ Public Class Project
             ' relative to the database project folder: ProjectSrc C:\Db\Db.dbp and FilePath
             ' C:\Db\out\All.sql give out/All.sql after the project path.
             CodeManagement.Save("", FilePath, VSDatabaseProject, VSDatabaseProject.SourceControl.Project & "/" & FilePath.Replace(VSDatabaseProject.ProjectSrc.Substring(0, VSDatabaseProject.ProjectSrc.LastIndexOf("\") + 1), "").Replace("\", "/"))
+            VSDatabaseProject.AddFile(Me.Database.Filename)
         End If
 
 
@@ -1163,7 +1167,8 @@ Public Class Project
                     End Try
                 End If
 
-                If Not table1.IsCollection And ClassPath <> "" And Not Me.Database.SingleFile Then
+                ' The database project lists the scripts the output format writes.
+                If Not table1.IsCollection And Me.Database.OutputFormat = "One Stored Procedure Per File" Then
                     For Each sp As StoredProcedure In table1.StoredProcedures
                         If sp.Generate Then
                             ' Views get script files only for their Search and Select procedures.
@@ -1172,8 +1177,8 @@ Public Class Project
                             End If
                         End If
                     Next
-                Else
-                    VSDatabaseProject.AddFile(Me.Database.OutputPath & "\" & Me.Database.Filename & ".sql")
+                ElseIf Me.Database.OutputFormat = "One File Per Table/View" Then
+                    VSDatabaseProject.AddFile(table1.Name & ".sql")
                 End If
 
                 Try
@@ -1319,10 +1324,11 @@ Public Class Project
                 Dim x As String
 
                 info.FileName = xsdExePath
-                ' Example: "C:\Out\Base\Sales.xsd" /d /l:vb /n:"Data.Base" /o:"C:\Out\Base".
+                ' Example: "C:\Out\Base\Sales.xsd" /d /l:VB /n:"Data.Base" /o:"C:\Out\Base" (Mono's
+                ' xsd.exe knows the language only in capitals).
                 ' Quotes are stripped from the namespace so they cannot end the quoted argument
                 ' early.
-                info.Arguments = """" & schemaFile & """ /d /l:vb /n:""" & Strings.Replace(DataNamespace, """", "") & ".Base""" & " /o:""" & outputPath & """"
+                info.Arguments = """" & schemaFile & """ /d /l:VB /n:""" & Strings.Replace(DataNamespace, """", "") & ".Base""" & " /o:""" & outputPath & """"
                 info.CreateNoWindow = True
                 info.RedirectStandardError = True
                 info.RedirectStandardInput = True
@@ -1341,11 +1347,11 @@ Public Class Project
                     Dim sr As New StreamReader(VBDataSetFilePath)
 
                     x = sr.ReadToEnd
-                    ' Drops everything up to and including the "Imports System.Xml" line. The 20
-                    ' is 18 characters of text plus 2 for CRLF. The combined source already opens
-                    ' with the shared imports template, and Imports statements may not follow
+                    ' Drops everything before the "Namespace" line: the Option and Imports lines
+                    ' (Mono's xsd.exe writes no Imports). The combined source already opens
+                    ' with the shared imports template, and Options and Imports may not follow
                     ' declarations, so the file's own header has to go.
-                    x = x.Substring(x.IndexOf("Imports System.Xml") + 20)
+                    x = x.Substring(x.IndexOf("Namespace "))
 
                     DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & x)
                     sr.Close()

@@ -1482,7 +1482,8 @@ Public Class Table
             ' rows. Both procedures rely on IsCollection having found two child key columns.
             template = String.Format(template, "Get" & ChildTable.ClassName & PrimaryTable.CollectionName, AllPrimaryKeys, PrimaryTable.Name, Me.Name, PrimaryTable.Name & "." & PrimaryColumn.ParentColumn.Name, Me.Name & "." & PrimaryColumn.Name, Me.Name & "." & ChildColumn.Name, "@" & CleanName(ChildColumn.Name, Languages.VBNet), ExtendedProperties, Me.Database.Catalog, PrimarySelectColumns)
             If SingleFileName = "" Then
-                Save(template, Me.Database.OutputPath & "\" & Me.StoredProcedures(StoredProcedureTypes.Select).Name & ".sql", Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "\" & Me.StoredProcedures(StoredProcedureTypes.Select).Name & ".sql")
+                ' Appended to the first direction's file, which the Save above began.
+                Append(template, Me.Database.OutputPath & "\" & Me.StoredProcedures(StoredProcedureTypes.Select).Name & ".sql", Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "\" & Me.StoredProcedures(StoredProcedureTypes.Select).Name & ".sql")
             Else
                 Append(template & vbCrLf & vbCrLf, SingleFileName, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "\" & SingleFileName)
             End If

@@ -494,6 +494,8 @@ Partial Public Class frmMain
             Me.timerGenerate.Stop()
             Me.panelProgress.Visible = False
             Me.ProjectThread = Nothing
+            ' A run that ended early (stopped, failed, path missing) leaves the chosen table too.
+            Me.TableToGenerate = Nothing
             ShowErrors()
         End If
 

@@ -139,6 +139,9 @@ Partial Public Class frmMain
                 End If
             Next
         Next
+        ' The new names count as a change, and the tree shows them in Code Style.
+        Me.frmProjectView.CurrentProject.Database.IsChanged = True
+        If mnuServerDisplayCode.Checked Then FormatTree("Code Style")
 
     End Sub
 
@@ -241,6 +244,7 @@ Partial Public Class frmMain
                 Next
             Else
                 CType(e.Node.Tag, Table).Create = CType(IIf(e.Node.Checked, False, True), Boolean)
+                CType(e.Node.Tag, Table).IsChanged = True
                 ' Opens the gate for the column branch while this table's columns are set, then
                 ' closes it.
                 UnCheckingColumns = True

@@ -112,14 +112,23 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Generates the current project on its own thread with the build configuration chosen in
-    ''' the toolbar; timerGenerate hides the progress and shows the logs when it ends.
+    ''' the toolbar; timerGenerate hides the progress and shows the logs when it ends. An error
+    ''' that Generate lets through (e.g. Generate Now before the other tables were generated) ends
+    ''' the run in the Error Log instead of ending the program.
     ''' </summary>
     Public Sub Generate()
         Me.frmProjectView.CurrentProject.Form = Me
         Me.frmProjectView.CurrentProject.BuildConfiguration = Me.cboBuildConfig.ControlText
         Me.IsGenerated = False
         Me.panelProgress.Visible = True
-        Me.ProjectThread = New Thread(AddressOf Me.frmProjectView.CurrentProject.Generate)
+        Me.ProjectThread = New Thread(Sub()
+                                          Try
+                                              Me.frmProjectView.CurrentProject.Generate()
+                                          Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+                                              norleZo.Generator.ErrorLog.Messages.Add(ex.Message)
+                                              Me.ProjectThread = Nothing
+                                          End Try
+                                      End Sub)
         Me.ProjectThread.Start()
         Me.timerGenerate.Start()
     End Sub

@@ -89,6 +89,13 @@ Partial Public Class frmProjectView
                     Project.ClassOutput = SaveAsProject.ClassOutput
                     Project.Database = SaveAsProject.Database
                     Project.DataNamespace = SaveAsProject.DataNamespace
+                    Project.DataProject = SaveAsProject.DataProject
+                    Project.BusinessOutput = SaveAsProject.BusinessOutput
+                    Project.BusinessProject = SaveAsProject.BusinessProject
+                    Project.BusinessNamespace = SaveAsProject.BusinessNamespace
+                    Project.BusinessComponent = SaveAsProject.BusinessComponent
+                    Project.RootNamespace = SaveAsProject.RootNamespace
+                    Project.BuildConfiguration = SaveAsProject.BuildConfiguration
                     Project.Description = SaveAsProject.Description
                     Project.Parent = SaveAsProject.Parent
                     Project.CreatedOn = Now
@@ -167,7 +174,9 @@ Partial Public Class frmProjectView
                 frmMain.frmSource.rdoWindowsAuth.Checked = True
             End If
             ' This form is hidden before the connection form is shown modally or the
-            ' connection starts.
+            ' connection starts. The OK result re-enables the main window (a dialog only
+            ' hidden leaves its owner disabled under Mono).
+            Me.DialogResult = DialogResult.OK
             Me.Hide()
             ' Connect only when server and catalog are set. Unless the method is exactly
             ' "Windows", a username and a password are also needed; otherwise the connection
@@ -223,7 +232,7 @@ Partial Public Class frmProjectView
 
     Private Sub lvwProjects_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwProjects.SelectedIndexChanged
         Dim Project As Project
-        If (Not IsNothing(SaveAsProject) Or (lvwProjects.SelectedItems.Count > 0 AndAlso IsNothing(lvwProjects.SelectedItems(0).Tag))) Then
+        If (lvwProjects.SelectedItems.Count > 0 AndAlso (Not IsNothing(SaveAsProject) Or IsNothing(lvwProjects.SelectedItems(0).Tag))) Then
             txtName.Text = ""
             txtSolution.Text = ""
             If (lvwProjects.SelectedItems(0).Index = 0) Then
@@ -257,11 +266,15 @@ Partial Public Class frmProjectView
     Private Sub lvwProjects_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lvwProjects.AfterLabelEdit
         Dim Project As Project
 
-        If IsNothing(lvwProjects.SelectedItems(0).Tag) Then
+        ' Escape ends the edit with no label; the fixed items are never renamed.
+        If IsNothing(lvwProjects.SelectedItems(0).Tag) Or IsNothing(e.Label) Then
             e.CancelEdit = True
             Exit Sub
         End If
         Project = CType(Projects(lvwProjects.SelectedItems(0).Index - 2), Project)
+        ' A listed solution not opened yet holds only what Solutions.xml gives; it is read
+        ' first, so Save rewrites its file with its settings and tables.
+        If Project.ID.Equals(Guid.Empty) Then Project.Open()
         Project.Name = e.Label
         Project.Save()
         ' The matching Solution element in Solutions.xml is found by the same position minus 2

@@ -14,7 +14,8 @@ Public Class frmSource
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         frmMain.Connect(True)
         ' Hide keeps the instance and its loaded lists for the next showing, whereas Cancel
-        ' closes the dialog.
+        ' closes the dialog. The OK result re-enables the main window under Mono.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

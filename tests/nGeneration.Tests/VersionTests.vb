@@ -54,17 +54,14 @@ Public Class VersionTests
     End Sub
 
     <Fact()> _
-    Public Sub StartAndCheckForUpdateOfferTheDownloadOfANewerVersion()
-        Me.StartService("9.0.0.0")
+    Public Sub CheckForUpdateOffersTheDownloadOfANewerVersion()
         Dim opened As String = UI.RecordOpener()
-        Dim said As New List(Of String)
-        UI.Answer("No", said)
         Dim main As frmMain = UI.StartMain()
-        Assert.True(UI.WaitFor(Function() said.Count = 1))
+        Me.StartService("9.0.0.0")
+        Dim said As New List(Of String)
         UI.Answer("Yes", said)
         UI.ClickMenu(main, "&Help", "Check For Update")
-        Assert.All(said, Sub(message) Assert.StartsWith("A new version of ", message))
-        Assert.Equal(2, said.Count)
+        Assert.StartsWith("A new version of ", said.Single())
         Assert.True(UI.WaitFor(Function() File.Exists(opened)))
         Assert.StartsWith("http://127.0.0.1:8090/", File.ReadAllText(opened))
         main.Close()

@@ -1,0 +1,263 @@
+''' <summary>
+''' Generating the analyzed sample from each place that offers it: scripts in each output format, the data and
+''' business layers, their project files, the database project's entries and the compiled DLLs; a single table;
+''' a missing path; Pause and Stop; regeneration; a read-only file under SourceSafe.
+''' </summary>
+<Collection("Sample database")> _
+Public Class GenerateTests
+    Inherits SolutionFolder
+
+    Private Db As SampleDatabase
+
+    Public Sub New(ByVal db As SampleDatabase)
+        Me.Db = db
+    End Sub
+
+    ''' <summary>
+    ''' The analyzed sample with its paths and namespaces set as Project Properties sets them, under the test
+    ''' folder, with an empty VS database project whose Create Scripts folder takes the scripts.
+    ''' </summary>
+    Private Function Analyzed(ByVal format As String, ByVal configuration As String) As frmMain
+        Dim main As frmMain = Db.Analyze()
+        Dim project As Project = main.frmProjectView.CurrentProject
+        project.ClassOutput = Me.Folder & "\Data"
+        project.BusinessOutput = Me.Folder & "\Business"
+        project.Database.DatabaseProject = Me.Folder & "\Sample\Sample.dbp"
+        project.Database.OutputPath = Me.Folder & "\Sample\Create Scripts"
+        project.Database.OutputFormat = format
+        project.Database.Filename = "Sample.sql"
+        project.RootNamespace = "Shop"
+        Directory.CreateDirectory(Path.Combine(Me.Folder, "Sample"))
+        File.WriteAllText(Path.Combine(Me.Folder, "Sample/Sample.dbp"), String.Join(vbCrLf, _
+            "# Microsoft Developer Studio Project File - Database Project", "Begin DataProject = ""Sample""", "   MSDTVersion = ""80""", _
+            "   Begin Folder = ""Change Scripts""", "   End", "   Begin Folder = ""Create Scripts""", "   End", _
+            "   Begin Folder = ""Queries""", "   End", "End", ""))
+        main.cboBuildConfig.ControlText = configuration
+        Return main
+    End Function
+
+    ''' <summary>
+    ''' Waits for the run to end: its timer stops and hides the progress.
+    ''' </summary>
+    Private Shared Sub Generated(ByVal main As frmMain)
+        Assert.True(UI.WaitFor(Function() Not main.timerGenerate.Enabled, 120))
+        Assert.False(main.panelProgress.Visible)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the window, not saving the solution if it asks.
+    ''' </summary>
+    Private Shared Sub Close(ByVal main As frmMain)
+        If main.frmProjectView.CurrentProject.IsChanged Then UI.Answer("No")
+        main.Close()
+    End Sub
+
+    Private Function Output(ByVal file As String) As String
+        Return Path.Combine(Me.Folder, file)
+    End Function
+
+    Private Function Scripts() As String()
+        Return Directory.GetFiles(Output("Sample/Create Scripts")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray()
+    End Function
+
+    Private Function DatabaseProjectScripts() As String()
+        Return File.ReadAllLines(Output("Sample/Sample.dbp")).Where(Function(l) l.Trim().StartsWith("Script = ")) _
+            .Select(Function(l) l.Trim().Substring(10).TrimEnd(""""c)).OrderBy(Function(f) f).ToArray()
+    End Function
+
+    Private Shared Function Procedures(ByVal script As String) As Integer
+        Return Text.RegularExpressions.Regex.Matches(File.ReadAllText(script), "CREATE PROCEDURE").Count
+    End Function
+
+    ''' <summary>
+    ''' Loads a built DLL from its bytes (the file stays free for the next build); a business DLL finds the data
+    ''' DLL it was built against.
+    ''' </summary>
+    Private Shared Function Load(ByVal dll As String, Optional ByVal data As Reflection.Assembly = Nothing) As Reflection.Assembly
+        Dim loaded As Reflection.Assembly = Reflection.Assembly.Load(File.ReadAllBytes(dll))
+        If Not IsNothing(data) Then AddHandler AppDomain.CurrentDomain.AssemblyResolve, Function(s, e) If(e.Name.StartsWith(data.GetName().Name & ","), data, Nothing)
+        Return loaded
+    End Function
+
+    Private Shared ReadOnly SampleScripts() As String = { _
+        "GetCustomer.sql", "GetOrder.sql", "GetOrderProduct.sql", "GetProduct.sql", "GetProductList.sql", _
+        "NewCustomer.sql", "NewOrder.sql", "NewOrderProduct.sql", "NewProduct.sql", _
+        "RemoveCustomer.sql", "RemoveOrder.sql", "RemoveOrderProduct.sql", "RemoveProduct.sql", _
+        "SearchCustomers.sql", "SearchOrders.sql", "SearchProductLists.sql", "SearchProducts.sql", _
+        "UpdateCustomer.sql", "UpdateOrder.sql", "UpdateProduct.sql"}
+
+    ''' <summary>
+    ''' The procedures of those scripts: the link table's Get script holds one for each direction.
+    ''' </summary>
+    Private Const SampleProcedures As Integer = 21
+
+    <Fact()> _
+    Public Sub GenerateCodeWritesEveryScriptTheLayersTheirProjectsAndBuildsBothDllsPauseHoldingTheRun()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Assert.True(main.panelProgress.Visible)
+        UI.ClickMenu(main, "&Project", "Pause")
+        UI.WaitFor(Function() False, 1)
+        Assert.True(main.ProjectThread.ThreadState.HasFlag(Threading.ThreadState.Suspended))
+        Assert.False(main.IsGenerated)
+        Assert.True(main.panelProgress.Visible)
+        UI.ClickMenu(main, "&Project", "Continue")
+        Generated(main)
+        Assert.True(main.IsGenerated)
+        Assert.Equal("Error Log", main.dockErrors.Text)
+        Assert.Equal("Message Log", main.dockMessages.Text)
+
+        Assert.Equal(SampleScripts, Scripts())
+        Assert.Contains("CREATE PROCEDURE [dbo].[GetCustomer]", File.ReadAllText(Output("Sample/Create Scripts/GetCustomer.sql")))
+        Assert.Equal(SampleProcedures, SampleScripts.Sum(Function(s) Procedures(Output("Sample/Create Scripts/" & s))))
+        Assert.Equal(SampleScripts.Where(Function(s) Not s.Contains("OrderProduct")).OrderBy(Function(s) s), DatabaseProjectScripts())
+
+        Dim files() As String = {"Base\DataAccess.vb", "Base\ActivatorTypes.vb", "Interfaces\IClass.vb", "Customer.vb", "Order.vb", _
+                                 "Product.vb", "ProductList.vb", "Base\Sample.xsd", "Base\Sample.vb"}
+        Dim listed = Xml(Output("Data/Data.vbproj")).GetElementsByTagName("File").Cast(Of Xml.XmlElement)().Select(Function(f) f.GetAttribute("RelPath"))
+        For Each file As String In files
+            Assert.True(IO.File.Exists(Output("Data/" & file.Replace("\", "/"))), file)
+            Assert.Contains(file, listed)
+        Next
+
+        Dim data As Reflection.Assembly = Load(Output("Data/bin/Shop.Data.dll"))
+        Assert.True(GetType(System.Data.DataSet).IsAssignableFrom(data.GetType("Data.Base.Sample", True)))
+        Assert.NotNull(Activator.CreateInstance(data.GetType("Data.Customers", True)))
+        Dim business As Reflection.Assembly = Load(Output("Business/bin/Shop.Business.dll"), data)
+        Assert.Equal("Data.Customer", business.GetType("Business.Customer", True).BaseType.FullName)
+        Assert.True(File.Exists(Output("Business/bin/Shop.Data.pdb")))
+        Dim reference As Xml.XmlElement = Xml(Output("Business/Business.vbproj")).GetElementsByTagName("Reference").Cast(Of Xml.XmlElement)().Last()
+        Assert.Equal("Shop.Data", reference.GetAttribute("AssemblyName"))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub GenerateButtonWritesOneScriptFileAndBuildsForRelease()
+        Dim main As frmMain = Analyzed("One File", "Release")
+        UI.ClickButton(main, "Generate")
+        Generated(main)
+        Assert.Equal({"Sample.sql"}, Scripts())
+        Assert.Equal(SampleProcedures, Procedures(Output("Sample/Create Scripts/Sample.sql")))
+        Assert.Equal({"Sample.sql"}, DatabaseProjectScripts())
+        Assert.True(File.Exists(Output("Business/bin/Shop.Business.dll")))
+        Assert.False(File.Exists(Output("Business/bin/Shop.Data.pdb")))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub BuildProjectWritesOneScriptPerTableAndNoBuildBuildsNothing()
+        Dim main As frmMain = Analyzed("One File Per Table/View", "No Build")
+        UI.ClickMenu(main, "&Project", "Build Project")
+        Generated(main)
+        Dim tables() As String = {"Customers.sql", "OrderProducts.sql", "Orders.sql", "ProductList.sql", "Products.sql"}
+        Assert.Equal(tables, Scripts())
+        Assert.Equal(tables, DatabaseProjectScripts())
+        Assert.Equal(5, Procedures(Output("Sample/Create Scripts/Customers.sql")))
+        Assert.Equal(2, Procedures(Output("Sample/Create Scripts/ProductList.sql")))
+        Assert.True(File.Exists(Output("Data/Customer.vb")))
+        Assert.False(Directory.Exists(Output("Data/bin")))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub GenerateNowGeneratesThatTableOnceGenerateAllHasGeneratedTheOthers()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        main.tvwDatabase.SelectedNode = Node(main, "Orders")
+        UI.ClickMenu(main, "(mnuTable)", "Generate Now")
+        Generated(main)
+        Assert.Contains("Customer.vb", main.lvwErrors.Items(0).Text)
+        Assert.Equal("Error Log (1)", main.dockErrors.Text)
+
+        main.tvwDatabase.SelectedNode = main.tvwDatabase.Nodes(0)
+        UI.ClickMenu(main, "(conDatabase)", "Generate All")
+        Generated(main)
+        Assert.Equal(SampleScripts, Scripts())
+        Directory.Delete(Output("Sample/Create Scripts"), True)
+        Dim built As Date = File.GetLastWriteTime(Output("Data/bin/Shop.Data.dll"))
+
+        main.tvwDatabase.SelectedNode = Node(main, "Orders")
+        UI.ClickMenu(main, "(mnuTable)", "Generate Now")
+        Generated(main)
+        Assert.Equal("Error Log", main.dockErrors.Text)
+        Assert.Equal({"GetOrder.sql", "NewOrder.sql", "RemoveOrder.sql", "SearchOrders.sql", "UpdateOrder.sql"}, Scripts())
+        Assert.True(File.GetLastWriteTime(Output("Data/bin/Shop.Data.dll")) > built)
+        Assert.NotNull(Load(Output("Data/bin/Shop.Data.dll")).GetType("Data.Customer", True))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub AMissingOutputPathStopsWithItsMessage()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        main.frmProjectView.CurrentProject.ClassOutput = ""
+        Dim said As New List(Of String)
+        UI.Answer("OK", said)
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.Equal({"Missing either the Data, Business, or Database path."}, said)
+        Assert.False(Directory.Exists(Output("Business")))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub StopEndsTheRun()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        UI.ClickMenu(main, "&Project", "Stop")
+        Generated(main)
+        Assert.False(main.IsGenerated)
+        Assert.False(File.Exists(Output("Business/bin/Shop.Business.dll")))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub RegeneratingKeepsTheBusinessClassAndWhatIsOutsideTheGeneratedRegion()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Dim customers As String = Output("Business/Customers.vb")
+        Dim kept As String = File.ReadAllText(customers)
+        File.WriteAllText(customers, kept.Replace("Return Me", "Return Nothing").Replace("    End Class", _
+            "        Public Function Newest() As Integer" & vbCrLf & "            Return 1" & vbCrLf & "        End Function" & vbCrLf & "    End Class"))
+        File.AppendAllText(Output("Business/Customer.vb"), "' kept")
+
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.Equal("Error Log", main.dockErrors.Text)
+        Assert.Contains("Return Me", File.ReadAllText(customers))
+        Assert.DoesNotContain("Return Nothing", File.ReadAllText(customers))
+        Assert.EndsWith("' kept", File.ReadAllText(Output("Business/Customer.vb")))
+        Dim business As Reflection.Assembly = Load(Output("Business/bin/Shop.Business.dll"), Load(Output("Data/bin/Shop.Data.dll")))
+        Assert.NotNull(business.GetType("Business.Customers", True).GetMethod("Newest"))
+        Close(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub AReadOnlyFileUnderSourceSafeIsCheckedOutAndRewritten()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        Dim vss As String = Output("vss")
+        Directory.CreateDirectory(Path.Combine(vss, "data/Data/Customer.vb"))
+        File.WriteAllText(Path.Combine(vss, "srcsafe.ini"), "")
+        File.WriteAllText(Path.Combine(vss, "users.txt"), Environment.UserName & "=" & vbLf)
+        File.WriteAllText(Path.Combine(vss, "data/Data/Customer.vb/1"), "' checked in")
+        Directory.CreateDirectory(Output("Data"))
+        File.WriteAllText(Output("Data/mssccprj.scc"), String.Join(vbCrLf, "SCC = This is a Source Code Control file", "", _
+            "[Data.vbproj]", "SCC_Aux_Path = """ & vss & """", "SCC_Project_Name = ""$/Data"", AAAAAAAA", ""))
+        File.WriteAllText(Output("Data/Customer.vb"), "' checked in")
+        File.SetAttributes(Output("Data/Customer.vb"), FileAttributes.ReadOnly)
+        Dim ssdir As String = Environment.GetEnvironmentVariable("SSDIR")
+        Environment.SetEnvironmentVariable("SSDIR", vss)
+        Try
+            UI.ClickMenu(main, "&Project", "&Generate Code")
+            Generated(main)
+        Finally
+            Environment.SetEnvironmentVariable("SSDIR", ssdir)
+        End Try
+        Dim checkout() As String = File.ReadAllText(Path.Combine(vss, "data/Data/Customer.vb/checkouts.txt")).Split(vbTab)
+        Assert.Equal(Environment.UserName, checkout(0))
+        Assert.Equal(Output("Data/Customer.vb"), checkout(4))
+        Assert.False(File.GetAttributes(Output("Data/Customer.vb")).HasFlag(FileAttributes.ReadOnly))
+        Assert.Contains("Public Class [Customer]", File.ReadAllText(Output("Data/Customer.vb")))
+        Close(main)
+    End Sub
+
+End Class
