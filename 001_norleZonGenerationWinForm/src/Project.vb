@@ -505,11 +505,13 @@ Public Class Project
 
             For Each column As Column In Table.Columns
                 Dim i As Integer = 0
+                Dim inIndex As Boolean = False
 
                 For i = 1 To 16
                     ' Column names are compared case-insensitively.
                     If dr.Item("IndCol" & i).ToString.ToUpper = column.Name.ToUpper Then
                         column.IsIndexed = True
+                        inIndex = True
 
                         ' Status values 4098 and 18450 are the ones this code treats as unique
                         ' indexes.
@@ -532,7 +534,7 @@ Public Class Project
                     End If
                 Next
 
-                If CInt(dr.Item("status")) = 4098 Then
+                If CInt(dr.Item("status")) = 4098 And inIndex Then
                     column.IsUnique = True
                     ix.IsUnique = True
 

@@ -30,6 +30,7 @@ Public Class AnalyzeTests
         Assert.Contains(customers.ForeignKeys.Cast(Of ForeignKey)(), Function(fk) fk.Name = "FK_Orders_Customers")
         Assert.Same(customers.Columns("CustomerID"), customers.Columns("ReferredBy").ParentColumn)
         Assert.Equal("Email", customers.Constraints("UQ_Customers_Email").Columns(0).Name)
+        Assert.True(customers.Columns("Email").IsUnique And Not customers.Columns("Notes").IsUnique)
         Assert.True(tables("OrderProducts").IsCollection)
         SampleDatabase.CloseWithoutSaving(main)
     End Sub
