@@ -112,25 +112,29 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Generates the current project on its own thread with the build configuration chosen in
-    ''' the toolbar; timerGenerate hides the progress and shows the logs when it ends. An error
-    ''' that Generate lets through (e.g. Generate Now before the other tables were generated) ends
-    ''' the run in the Error Log instead of ending the program.
+    ''' the toolbar; timerGenerate hides the progress and shows the logs when it ends.
     ''' </summary>
     Public Sub Generate()
         Me.frmProjectView.CurrentProject.Form = Me
         Me.frmProjectView.CurrentProject.BuildConfiguration = Me.cboBuildConfig.ControlText
         Me.IsGenerated = False
         Me.panelProgress.Visible = True
-        Me.ProjectThread = New Thread(Sub()
-                                          Try
-                                              Me.frmProjectView.CurrentProject.Generate()
-                                          Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
-                                              norleZo.Generator.ErrorLog.Messages.Add(ex.Message)
-                                              Me.ProjectThread = Nothing
-                                          End Try
-                                      End Sub)
+        Me.ProjectThread = New Thread(AddressOf Me.GenerateProject)
         Me.ProjectThread.Start()
         Me.timerGenerate.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The generating thread. An error that Generate lets through (e.g. Generate Now before the
+    ''' other tables were generated) ends the run in the Error Log instead of ending the program.
+    ''' </summary>
+    Private Sub GenerateProject()
+        Try
+            Me.frmProjectView.CurrentProject.Generate()
+        Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+            ErrorLog.Messages.Add(ex.Message)
+            Me.ProjectThread = Nothing
+        End Try
     End Sub
 
     'Form overrides dispose to clean up the component list.
