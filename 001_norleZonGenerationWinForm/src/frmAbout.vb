@@ -20,13 +20,15 @@ Public Class frmAbout
     End Sub
 
     Private Sub lnkCopyright_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkCopyright.LinkClicked
-        System.Diagnostics.Process.Start("http://www.norleZo.com/Legal/Copyright.aspx")
+        CType(Me.Owner, frmMain).OpenDownloadLocation("http://www.norleZo.com/Legal/Copyright.aspx")
         ' Hide keeps the form alive so it can be shown again, unlike the close paths, which
-        ' dispose it.
+        ' dispose it. Each path sets a result first: under Mono that re-enables the main window.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
     Private Sub lnkClose_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkClose.LinkClicked
+        Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
     End Sub
 
@@ -38,11 +40,13 @@ Public Class frmAbout
     ''' ControlBox is False, so this click and the Close link are the only ways out.
     ''' </summary>
     Private Sub frmAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
+        Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
     End Sub
 
     Private Sub lnkPortions_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkPortions.LinkClicked
-        Process.Start("http://www.portions-author.example")
+        CType(Me.Owner, frmMain).OpenDownloadLocation("http://www.portions-author.example")
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

@@ -50,7 +50,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OpenDownloadLocation(ByVal location As String)
+    Friend Sub OpenDownloadLocation(ByVal location As String)
         Dim target As Uri = Nothing
         ' Only an absolute http or https address reaches Process.Start, which would otherwise open
         ' any file or scheme. The exception lands in the caller's catch block.

@@ -25,16 +25,28 @@ Public Class MainWindowTests
     End Sub
 
     <Fact()> _
-    Public Sub HelpAboutOpensAndCloses()
+    Public Sub HelpAboutShowsTheVersionAndItsCloseLinkReturnsToTheMainWindow()
         Dim main As frmMain = UI.StartMain()
-        Dim about As Form = Nothing
-        UI.OnShown(Function(f) TypeOf f Is frmAbout, Sub(f)
-                                                         about = f
-                                                         f.Close()
-                                                     End Sub)
+        UI.OnShown(Function(f) TypeOf f Is frmAbout, Sub(f) UI.ClickLink(CType(f, frmAbout).lnkClose))
         UI.ClickMenu(main, "&Help", "&About")
-        Assert.NotNull(about)
-        Assert.False(about.Visible)
+        ' The program's product version, which About shows when the program runs.
+        Assert.Equal("1.1.0.0", FileVersionInfo.GetVersionInfo(GetType(frmMain).Assembly.Location).ProductVersion)
+        Assert.True(main.Enabled)
+        main.dockErrors.LayoutSystem.Collapsed = True
+        UI.ClickMenu(main, "View", "Errors")
+        Assert.False(main.dockErrors.LayoutSystem.Collapsed)
+        main.Close()
+    End Sub
+
+    <Fact()> _
+    Public Sub AboutsCopyrightLinkHandsItsPageToTheOpener()
+        Dim opened As String = UI.RecordOpener()
+        Dim main As frmMain = UI.StartMain()
+        UI.OnShown(Function(f) TypeOf f Is frmAbout, Sub(f) UI.ClickLink(CType(f, frmAbout).lnkCopyright))
+        UI.ClickMenu(main, "&Help", "&About")
+        Assert.True(UI.WaitFor(Function() File.Exists(opened)))
+        Assert.Equal({"http://www.norlezo.com/Legal/Copyright.aspx"}, File.ReadAllLines(opened))
+        Assert.True(main.Enabled)
         main.Close()
     End Sub
 

@@ -72,6 +72,13 @@ Public Module UI
         Strips(form).SelectMany(Function(s) s.Items.OfType(Of ToolStripButton)).First(Function(b) b.Text = text).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Raises the link's LinkClicked as a click on it does.
+    ''' </summary>
+    Public Sub ClickLink(ByVal link As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+    End Sub
+
     Private Function Strips(ByVal parent As Control) As List(Of ToolStrip)
         Dim found As New List(Of ToolStrip)
         For Each c As Control In parent.Controls
