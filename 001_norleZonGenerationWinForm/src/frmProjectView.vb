@@ -116,6 +116,7 @@ Partial Public Class frmProjectView
                 If (dlgResult = DialogResult.OK) Then
                     Project = New Project
                     Project.Src = fileSolution.FileName
+                    Project.Parent = Projects
                     Dim doc As New XmlDocument
                     doc.Load(fileSolution.FileName)
                     ' Only a root element named Solution with a Version attribute of 2 or less
@@ -266,20 +267,22 @@ Partial Public Class frmProjectView
     Private Sub lvwProjects_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lvwProjects.AfterLabelEdit
         Dim Project As Project
 
-        ' Escape ends the edit with no label; the fixed items are never renamed.
-        If IsNothing(lvwProjects.SelectedItems(0).Tag) Or IsNothing(e.Label) Then
+        ' Escape ends the edit with no label; the fixed items are never renamed. The edited
+        ' item is the event's: a click elsewhere that ends the edit may leave no selection.
+        If IsNothing(lvwProjects.Items(e.Item).Tag) Or IsNothing(e.Label) Then
             e.CancelEdit = True
             Exit Sub
         End If
-        Project = CType(Projects(lvwProjects.SelectedItems(0).Index - 2), Project)
+        Project = CType(Projects(e.Item - 2), Project)
         ' A listed solution not opened yet holds only what Solutions.xml gives; it is read
         ' first, so Save rewrites its file with its settings and tables.
         If Project.ID.Equals(Guid.Empty) Then Project.Open()
-        Project.Name = e.Label
+        ' Under Mono the Enter that ends the edit is part of the label.
+        Project.Name = e.Label.TrimEnd(vbCrLf.ToCharArray())
         Project.Save()
         ' The matching Solution element in Solutions.xml is found by the same position minus 2
         ' and renamed, so the list file stays in step with the solution file.
-        Projects.XmlProjects.GetElementsByTagName("Solution").Item(lvwProjects.SelectedItems(0).Index - 2).Attributes("Name").Value = e.Label
+        Projects.XmlProjects.GetElementsByTagName("Solution").Item(e.Item - 2).Attributes("Name").Value = Project.Name
         Projects.Save()
     End Sub
 

@@ -53,7 +53,7 @@ Public Class SolutionTests
     End Sub
 
     <Fact()> _
-    Public Sub ExistingSolutionOpensFromTheFileDialogAndAnInvalidFileAsksAgain()
+    Public Sub ExistingSolutionOpensFromTheFileDialogAnInvalidFileAsksAgainAndSaveAsListsItsCopy()
         Dim valid As String = Path.Combine(Me.Folder, "Valid.xml")
         Dim invalid As String = Path.Combine(Me.Folder, "Invalid.xml")
         Dim creator As New Projects
@@ -75,11 +75,27 @@ Public Class SolutionTests
         Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Valid)") AndAlso Not main.frmSource.Visible))
         Assert.Equal(New String() {"This solution does not appear to be valid."}, said.ToArray())
         Assert.Equal(valid, Xml(ListFile).SelectSingleNode("//Solution[@Name='Valid']/@Src").Value)
+
+        UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
+            Sub(f)
+                Dim chooser As frmProjectView = CType(f, frmProjectView)
+                chooser.txtName.Text = "Copy"
+                AnswerFolder(chooser.fldSolution, Me.Folder)
+                chooser.btnBrowse.PerformClick()
+                UI.OnShown(Function(g) TypeOf g Is frmSource, Sub(g) g.Close())
+                chooser.btnOK.PerformClick()
+                ' A failed Save As keeps the chooser open.
+                If chooser.Visible Then chooser.Close()
+            End Sub)
+        UI.ClickMenu(main, "&File", "Save &As...")
+        Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Copy)") AndAlso Not main.frmSource.Visible))
+        Assert.Equal("Copy", main.frmProjectView.CurrentProject.Name)
+        Assert.Equal(Me.Folder & "\Copy.xml", Xml(ListFile).SelectSingleNode("//Solution[@Name='Copy']/@Src").Value)
         CloseMain(main)
     End Sub
 
     <Fact()> _
-    Public Sub ListedSolutionIsRenamedRemovedAndOpened()
+    Public Sub ListedSolutionIsRenamedByEnterOrWithNoSelectionRemovedAndOpened()
         Dim list As New Projects
         list.Open(ListFile)
         Dim one As Project = list.Create("One", Languages.VBNet, Path.Combine(Me.Folder, "One.xml"))
@@ -89,14 +105,21 @@ Public Class SolutionTests
         list.Save()
         Dim items As New List(Of String)
         Dim escaped As String = Nothing
+        Dim renamed As New List(Of String)
         Dim main As New frmMain
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
             Sub(f)
                 Dim chooser As frmProjectView = CType(f, frmProjectView)
                 chooser.lvwProjects.Items(2).Selected = True
-                LabelEdited(chooser.lvwProjects, Nothing)
+                LabelEdited(chooser.lvwProjects, 2, Nothing)
                 escaped = Xml(ListFile).SelectSingleNode("//Solution/@Name").Value
-                LabelEdited(chooser.lvwProjects, "Uno")
+                ' Mono's edit box passes the Enter that ends the edit; a click elsewhere may leave no selection.
+                LabelEdited(chooser.lvwProjects, 2, "Uno" & vbLf)
+                chooser.lvwProjects.SelectedItems.Clear()
+                LabelEdited(chooser.lvwProjects, 3, "Dos")
+                For Each name As Xml.XmlNode In Xml(ListFile).SelectNodes("//Solution/@Name")
+                    renamed.Add(name.Value)
+                Next
                 chooser.lvwProjects.Items(3).Selected = True
                 UI.Answer("Yes")
                 chooser.mnuListViewRemove.PerformClick()
@@ -111,13 +134,14 @@ Public Class SolutionTests
 
         Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Uno)") AndAlso Not main.frmSource.Visible))
         Assert.Equal("One", escaped)
+        Assert.Equal(New String() {"Uno", "Dos"}, renamed.ToArray())
         Assert.Equal(New String() {"New Solution", "Existing Solution", "Uno"}, items.ToArray())
         Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution[@Name='Uno']").Count)
         Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution").Count)
-        Dim renamed As Xml.XmlDocument = Xml(Path.Combine(Me.Folder, "One.xml"))
-        Assert.Equal("Uno", renamed.SelectSingleNode("/Solution/Project/@Name").Value)
-        Assert.Equal("Kept", renamed.SelectSingleNode("//Classes/@Namespace").Value)
-        Assert.True(File.Exists(Path.Combine(Me.Folder, "Two.xml")))
+        Dim uno As Xml.XmlDocument = Xml(Path.Combine(Me.Folder, "One.xml"))
+        Assert.Equal("Uno", uno.SelectSingleNode("/Solution/Project/@Name").Value)
+        Assert.Equal("Kept", uno.SelectSingleNode("//Classes/@Namespace").Value)
+        Assert.Equal("Dos", Xml(Path.Combine(Me.Folder, "Two.xml")).SelectSingleNode("/Solution/Project/@Name").Value)
         CloseMain(main)
     End Sub
 
@@ -240,11 +264,11 @@ Public Class SolutionTests
     End Function
 
     ''' <summary>
-    ''' Ends a label edit of the selected solution in the list as the ListView does (Nothing is Escape).
+    ''' Ends a label edit of the solution at that index in the list as the ListView does (Nothing is Escape).
     ''' </summary>
-    Private Shared Sub LabelEdited(ByVal list As ListView, ByVal label As String)
+    Private Shared Sub LabelEdited(ByVal list As ListView, ByVal index As Integer, ByVal label As String)
         GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(list, New Object() {New LabelEditEventArgs(list.SelectedIndices(0), label)})
+            .Invoke(list, New Object() {New LabelEditEventArgs(index, label)})
     End Sub
 
 End Class
