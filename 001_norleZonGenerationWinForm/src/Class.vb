@@ -146,7 +146,7 @@ Public Class DatabaseProject
                 ' This assumes OutputPath starts with the project file's folder. For example,
                 ' project "C:\Db\Db.dbp" and output "C:\Db\Scripts\Tables" give the segments
                 ' "Scripts" and "Tables".
-                Dim str() As String = Project.Database.OutputPath.Substring(Project.Database.DatabaseProject.LastIndexOf("\") + 1).Split("\")
+                Dim str() As String = Project.Database.OutputPath.Substring(Project.Database.DatabaseProject.LastIndexOfAny("\/".ToCharArray()) + 1).Split("\/".ToCharArray())
                 Lines = Regex.Split(Content, vbCrLf)
                 Dim indent As Integer = 0
                 For Each line As String In Lines

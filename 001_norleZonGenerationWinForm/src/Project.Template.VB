@@ -120,7 +120,7 @@ Public Class VSProject
             System.Guid.NewGuid, _
             "1.0.*")
 
-        CodeManagement.Save(code, path.Substring(0, path.LastIndexOf("\") + 1) & "AssemblyInfo.vb", False, True)
+        CodeManagement.Save(code, path.Substring(0, path.LastIndexOfAny("\/".ToCharArray()) + 1) & "AssemblyInfo.vb", False, True)
 
     End Sub
 

@@ -201,10 +201,10 @@ Public Class ProjectProperties
             If Me.txtDataProject.Text <> "" And Me.txtClassPath.Text = "" Then
                 Try
                     ' Fills the output folder from the project file path only when the folder is
-                    ' empty. For example, C:\Src\Data\Data.vbproj gives C:\Src\Data. With no
-                    ' backslash, LastIndexOf returns -1 and Substring throws; the exception is
-                    ' swallowed and the folder stays empty.
-                    Me.txtClassPath.Text = Me.txtDataProject.Text.Substring(0, Me.txtDataProject.Text.LastIndexOf("\"))
+                    ' empty. For example, C:\Src\Data\Data.vbproj gives C:\Src\Data, /src/Data/Data.vbproj
+                    ' /src/Data. With no "\" or "/", Substring throws; the exception is swallowed
+                    ' and the folder stays empty.
+                    Me.txtClassPath.Text = Me.txtDataProject.Text.Substring(0, Me.txtDataProject.Text.LastIndexOfAny("\/".ToCharArray()))
                 Catch ex As Exception
                 End Try
             End If
@@ -217,7 +217,7 @@ Public Class ProjectProperties
 
             If Me.txtBusinessProject.Text <> "" And Me.txtBusinessPath.Text = "" Then
                 Try
-                    Me.txtBusinessPath.Text = Me.txtBusinessProject.Text.Substring(0, Me.txtBusinessProject.Text.LastIndexOf("\"))
+                    Me.txtBusinessPath.Text = Me.txtBusinessProject.Text.Substring(0, Me.txtBusinessProject.Text.LastIndexOfAny("\/".ToCharArray()))
                 Catch ex As Exception
                 End Try
             End If
@@ -234,7 +234,7 @@ Public Class ProjectProperties
             If Me.txtSQLProject.Text <> "" And Me.txtSQLPath.Text = "" Then
                 Try
                     ' For example, C:\Src\Db\Db.dbp gives C:\Src\Db\Create Scripts.
-                    Me.txtSQLPath.Text = Me.txtSQLProject.Text.Substring(0, Me.txtSQLProject.Text.LastIndexOf("\")) & "\Create Scripts"
+                    Me.txtSQLPath.Text = Me.txtSQLProject.Text.Substring(0, Me.txtSQLProject.Text.LastIndexOfAny("\/".ToCharArray())) & "\Create Scripts"
                 Catch ex As Exception
                 End Try
             End If

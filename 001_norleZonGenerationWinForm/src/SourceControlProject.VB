@@ -28,7 +28,7 @@ Public Class SourceControlProject
 
     Public Sub Open(ByVal source As String)
         If source <> "" Then
-            Open(source.Substring(0, source.LastIndexOf("\")), source.Substring(source.LastIndexOf("\") + 1))
+            Open(source.Substring(0, source.LastIndexOfAny("\/".ToCharArray())), source.Substring(source.LastIndexOfAny("\/".ToCharArray()) + 1))
         End If
     End Sub
 

@@ -1177,7 +1177,7 @@ Public Class Table
             ' The source-control path is ScriptPath with the project folder removed and
             ' backslashes turned to slashes. For example, with ProjectSrc "...\Db\Db.dbp", the
             ' script "...\Db\Out\Orders.sql" becomes "Out/Orders.sql".
-            Save("", ScriptPath, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "/" & ScriptPath.Replace(Me.Database.Project.VSDatabaseProject.ProjectSrc.Substring(0, Me.Database.Project.VSDatabaseProject.ProjectSrc.LastIndexOf("\") + 1), "").Replace("\", "/"))
+            Save("", ScriptPath, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "/" & ScriptPath.Replace(Me.Database.Project.VSDatabaseProject.ProjectSrc.Substring(0, Me.Database.Project.VSDatabaseProject.ProjectSrc.LastIndexOfAny("\/".ToCharArray()) + 1), "").Replace("\", "/"))
         ElseIf Me.Database.OutputFormat = "One Stored Procedure Per File" Then
             ScriptPath = ""
         End If

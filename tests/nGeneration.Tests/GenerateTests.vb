@@ -15,15 +15,19 @@ Public Class GenerateTests
 
     ''' <summary>
     ''' The analyzed sample with its paths and namespaces set as Project Properties sets them, under the test
-    ''' folder, with an empty VS database project whose Create Scripts folder takes the scripts.
+    ''' folder, with an empty VS database project whose Create Scripts folder takes the scripts. The paths are in
+    ''' the form that the dialogs give here, or in the Windows form without a drive when separator is "\".
     ''' </summary>
-    Private Function Analyzed(ByVal format As String, ByVal configuration As String) As frmMain
+    Private Function Analyzed(ByVal format As String, ByVal configuration As String, Optional ByVal separator As String = "/") As frmMain
         Dim main As frmMain = Db.Analyze()
         Dim project As Project = main.frmProjectView.CurrentProject
-        project.ClassOutput = Me.Folder & "\Data"
-        project.BusinessOutput = Me.Folder & "\Business"
-        project.Database.DatabaseProject = Me.Folder & "\Sample\Sample.dbp"
-        project.Database.OutputPath = Me.Folder & "\Sample\Create Scripts"
+        Dim folder As String = Me.Folder.Replace("/", separator) & separator
+        project.ClassOutput = folder & "Data"
+        project.DataProject = folder & "Data" & separator & "Data.vbproj"
+        project.BusinessOutput = folder & "Business"
+        project.BusinessProject = folder & "Business" & separator & "Business.vbproj"
+        project.Database.DatabaseProject = folder & "Sample" & separator & "Sample.dbp"
+        project.Database.OutputPath = folder & "Sample" & separator & "Create Scripts"
         project.Database.OutputFormat = format
         project.Database.Filename = "Sample.sql"
         project.RootNamespace = "Shop"
@@ -106,6 +110,8 @@ Public Class GenerateTests
         Assert.True(main.IsGenerated)
         Assert.Equal("Error Log", main.dockErrors.Text)
         Assert.Equal("Message Log", main.dockMessages.Text)
+        Assert.True(File.Exists(Output("Data/AssemblyInfo.vb")))
+        Assert.True(File.Exists(Output("Business/AssemblyInfo.vb")))
 
         Assert.Equal(SampleScripts, Scripts())
         Assert.Contains("CREATE PROCEDURE [dbo].[GetCustomer]", File.ReadAllText(Output("Sample/Create Scripts/GetCustomer.sql")))
@@ -132,8 +138,8 @@ Public Class GenerateTests
     End Sub
 
     <Fact()> _
-    Public Sub GenerateButtonWritesOneScriptFileAndBuildsForRelease()
-        Dim main As frmMain = Analyzed("One File", "Release")
+    Public Sub GenerateButtonWritesOneScriptFileAndBuildsForReleaseWithWindowsPathsWithoutADrive()
+        Dim main As frmMain = Analyzed("One File", "Release", "\")
         UI.ClickButton(main, "Generate")
         Generated(main)
         Assert.Equal({"Sample.sql"}, Scripts())
@@ -141,6 +147,7 @@ Public Class GenerateTests
         Assert.Equal({"Sample.sql"}, DatabaseProjectScripts())
         Assert.True(File.Exists(Output("Business/bin/Shop.Business.dll")))
         Assert.False(File.Exists(Output("Business/bin/Shop.Data.pdb")))
+        Assert.Equal("Error Log", main.dockErrors.Text)
         Close(main)
     End Sub
 

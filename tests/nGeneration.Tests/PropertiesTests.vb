@@ -95,8 +95,7 @@ Public Class PropertiesTests
             Sub(f)
                 Dim page As ProjectProperties = f.Controls.OfType(Of ProjectProperties)().First()
                 page.docProperties.ActiveDocument = page.dcDataAccess
-                AnswerFolder(page.fldClassPath, Me.Folder)
-                page.btnFindClassPath.PerformClick()
+                ' The project file picked fills the empty Path box with its folder.
                 AnswerFile(data)
                 page.btnDataProject.PerformClick()
                 Enter(page.txtDataNamespace, "Shop.Data", page.txtClassPath)
