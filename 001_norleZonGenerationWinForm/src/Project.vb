@@ -1140,9 +1140,9 @@ Public Class Project
         If Me.Database.OutputFormat = "One File" Then
             Dim FilePath As String = Me.Database.OutputPath & "\" & Me.Database.Filename
             ' Creates the empty script that the table loop fills. The source control path is made
-            ' relative to the database project folder: ProjectSrc C:\Db\Db.dbp and FilePath
+            ' relative to the database project folder, both with "/" for "\": ProjectSrc C:\Db\Db.dbp and FilePath
             ' C:\Db\out\All.sql give out/All.sql after the project path.
-            CodeManagement.Save("", FilePath, VSDatabaseProject, VSDatabaseProject.SourceControl.Project & "/" & FilePath.Replace(VSDatabaseProject.ProjectSrc.Substring(0, VSDatabaseProject.ProjectSrc.LastIndexOfAny("\/".ToCharArray()) + 1), "").Replace("\", "/"))
+            CodeManagement.Save("", FilePath, VSDatabaseProject, VSDatabaseProject.SourceControl.Project & "/" & FilePath.Replace("\", "/").Replace(VSDatabaseProject.ProjectSrc.Substring(0, VSDatabaseProject.ProjectSrc.LastIndexOfAny("\/".ToCharArray()) + 1).Replace("\", "/"), ""))
             VSDatabaseProject.AddFile(Me.Database.Filename)
         End If
 

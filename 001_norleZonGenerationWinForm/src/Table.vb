@@ -1174,10 +1174,10 @@ Public Class Table
             ScriptPath = ScriptPath & Me.Database.Filename
         ElseIf Me.Database.OutputFormat = "One File Per Table/View" Then
             ScriptPath = ScriptPath & Me.Name & ".sql"
-            ' The source-control path is ScriptPath with the project folder removed and
-            ' backslashes turned to slashes. For example, with ProjectSrc "...\Db\Db.dbp", the
+            ' The source-control path is ScriptPath with backslashes turned to slashes and the
+            ' project folder (its backslashes turned too) removed. For example, with ProjectSrc "...\Db\Db.dbp", the
             ' script "...\Db\Out\Orders.sql" becomes "Out/Orders.sql".
-            Save("", ScriptPath, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "/" & ScriptPath.Replace(Me.Database.Project.VSDatabaseProject.ProjectSrc.Substring(0, Me.Database.Project.VSDatabaseProject.ProjectSrc.LastIndexOfAny("\/".ToCharArray()) + 1), "").Replace("\", "/"))
+            Save("", ScriptPath, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "/" & ScriptPath.Replace("\", "/").Replace(Me.Database.Project.VSDatabaseProject.ProjectSrc.Substring(0, Me.Database.Project.VSDatabaseProject.ProjectSrc.LastIndexOfAny("\/".ToCharArray()) + 1).Replace("\", "/"), ""))
         ElseIf Me.Database.OutputFormat = "One Stored Procedure Per File" Then
             ScriptPath = ""
         End If

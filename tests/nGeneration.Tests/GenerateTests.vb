@@ -238,19 +238,28 @@ Public Class GenerateTests
         Close(main)
     End Sub
 
-    <Fact()> _
-    Public Sub AReadOnlyFileUnderSourceSafeIsCheckedOutAndRewritten()
-        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+    ''' <summary>
+    ''' A data class and a script, each read-only and checked in; the Database Path is in the form that Project
+    ''' Properties fills in from the database project, "\Create Scripts" after its folder.
+    ''' </summary>
+    <Theory()> _
+    <InlineData("One File", "Sample.sql")> _
+    <InlineData("One File Per Table/View", "Customers.sql")> _
+    Public Sub AReadOnlyFileUnderSourceSafeIsCheckedOutAndRewritten(ByVal format As String, ByVal script As String)
+        Dim main As frmMain = Analyzed(format, "Debug")
+        main.frmProjectView.CurrentProject.Database.OutputPath = Me.Folder & "/Sample\Create Scripts"
         Dim vss As String = Output("vss")
-        Directory.CreateDirectory(Path.Combine(vss, "data/Data/Customer.vb"))
-        File.WriteAllText(Path.Combine(vss, "srcsafe.ini"), "")
+        File.WriteAllText(Path.Combine(Directory.CreateDirectory(vss).FullName, "srcsafe.ini"), "")
         File.WriteAllText(Path.Combine(vss, "users.txt"), Environment.UserName & "=" & vbLf)
-        File.WriteAllText(Path.Combine(vss, "data/Data/Customer.vb/1"), "' checked in")
-        Directory.CreateDirectory(Output("Data"))
-        File.WriteAllText(Output("Data/mssccprj.scc"), String.Join(vbCrLf, "SCC = This is a Source Code Control file", "", _
-            "[Data.vbproj]", "SCC_Aux_Path = """ & vss & """", "SCC_Project_Name = ""$/Data"", AAAAAAAA", ""))
-        File.WriteAllText(Output("Data/Customer.vb"), "' checked in")
-        File.SetAttributes(Output("Data/Customer.vb"), FileAttributes.ReadOnly)
+        For Each item As String() In {New String() {"Data", "Data.vbproj", "Customer.vb"}, New String() {"Sample", "Sample.dbp", "Create Scripts/" & script}}
+            Directory.CreateDirectory(Path.Combine(vss, "data", item(0), item(2)))
+            File.WriteAllText(Path.Combine(vss, "data", item(0), item(2), "1"), "' checked in")
+            Directory.CreateDirectory(Path.GetDirectoryName(Output(item(0) & "/" & item(2))))
+            File.WriteAllText(Output(item(0) & "/mssccprj.scc"), String.Join(vbCrLf, "SCC = This is a Source Code Control file", "", _
+                "[" & item(1) & "]", "SCC_Aux_Path = """ & vss & """", "SCC_Project_Name = ""$/" & item(0) & """, AAAAAAAA", ""))
+            File.WriteAllText(Output(item(0) & "/" & item(2)), "' checked in")
+            File.SetAttributes(Output(item(0) & "/" & item(2)), FileAttributes.ReadOnly)
+        Next
         Dim ssdir As String = Environment.GetEnvironmentVariable("SSDIR")
         Environment.SetEnvironmentVariable("SSDIR", vss)
         Try
@@ -264,6 +273,10 @@ Public Class GenerateTests
         Assert.Equal(Output("Data/Customer.vb"), checkout(4))
         Assert.False(File.GetAttributes(Output("Data/Customer.vb")).HasFlag(FileAttributes.ReadOnly))
         Assert.Contains("Public Class [Customer]", File.ReadAllText(Output("Data/Customer.vb")))
+        checkout = File.ReadAllText(Path.Combine(vss, "data/Sample/Create Scripts", script, "checkouts.txt")).Split(vbTab)
+        Assert.Equal(Environment.UserName, checkout(0))
+        Assert.False(File.GetAttributes(Output("Sample/Create Scripts/" & script)).HasFlag(FileAttributes.ReadOnly))
+        Assert.InRange(Procedures(Output("Sample/Create Scripts/" & script)), 5, SampleProcedures)
         Close(main)
     End Sub
 
