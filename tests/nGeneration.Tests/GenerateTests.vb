@@ -243,9 +243,9 @@ Public Class GenerateTests
     ''' Properties fills in from the database project, "\Create Scripts" after its folder.
     ''' </summary>
     <Theory()> _
-    <InlineData("One File", "Sample.sql")> _
-    <InlineData("One File Per Table/View", "Customers.sql")> _
-    Public Sub AReadOnlyFileUnderSourceSafeIsCheckedOutAndRewritten(ByVal format As String, ByVal script As String)
+    <InlineData("One File", "Sample.sql", SampleProcedures)> _
+    <InlineData("One File Per Table/View", "Customers.sql", 5)> _
+    Public Sub AReadOnlyFileUnderSourceSafeIsCheckedOutAndRewritten(ByVal format As String, ByVal script As String, ByVal procedureCount As Integer)
         Dim main As frmMain = Analyzed(format, "Debug")
         main.frmProjectView.CurrentProject.Database.OutputPath = Me.Folder & "/Sample\Create Scripts"
         Dim vss As String = Output("vss")
@@ -276,7 +276,7 @@ Public Class GenerateTests
         checkout = File.ReadAllText(Path.Combine(vss, "data/Sample/Create Scripts", script, "checkouts.txt")).Split(vbTab)
         Assert.Equal(Environment.UserName, checkout(0))
         Assert.False(File.GetAttributes(Output("Sample/Create Scripts/" & script)).HasFlag(FileAttributes.ReadOnly))
-        Assert.InRange(Procedures(Output("Sample/Create Scripts/" & script)), 5, SampleProcedures)
+        Assert.Equal(procedureCount, Procedures(Output("Sample/Create Scripts/" & script)))
         Close(main)
     End Sub
 
