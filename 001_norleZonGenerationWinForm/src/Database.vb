@@ -426,7 +426,7 @@ Public Class Database
 
             ' Progress advances once for every table, skipped ones included, so the bar's maximum
             ' should equal Tables.Count.
-            progress.Increment(1)
+            Me.Project.Form.ShowStep(Nothing, 1)
 
         Next
 

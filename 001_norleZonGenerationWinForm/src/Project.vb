@@ -151,7 +151,7 @@ Public Class Project
     ''' </summary>
     Public Sub Analyze()
         If Database.Server <> "" And Database.Catalog <> "" Then
-            Form.statusMessage.Text = "Connecting to " & Database.Server & "." & Database.Catalog
+            Form.ShowStep("Connecting to " & Database.Server & "." & Database.Catalog)
             ' The connection timeout is given in seconds: a server that does not answer is retried
             ' for a minute, then reported in the error log.
             Form.sConn = New System.Text.StringBuilder("connection timeout=60;data source=" & Database.Server & _
@@ -167,7 +167,7 @@ Public Class Project
 
             Try
                 Form.Connection.Open()
-                Form.statusMessage.Text = "Analyzing " & Database.Catalog
+                Form.ShowStep("Analyzing " & Database.Catalog)
 
                 Dim VersionTable As New DataTable
                 ' The first cell of the first row is taken as the version string.
@@ -208,7 +208,7 @@ Public Class Project
                     ErrorLog.Messages.Add("Process manually stopped")
                 End If
 
-                Form.ShowErrors()
+                Form.BeginInvoke(New MethodInvoker(AddressOf Form.ShowErrors))
             Finally
                 Form.Connection.Close()
             End Try
@@ -399,7 +399,7 @@ Public Class Project
         Form.TableForeignKeysAdapter.SelectCommand.CommandText = "sp_MStablerefs '" & Strings.Replace(table.Name, "'", "''") & "', N'actualtables', N'both', NULL"
         Form.TableForeignKeysAdapter.Fill(dsTableFKs, "TableFKs")
 
-        Form.statusMessage.Text = "Analyzing " & Database.Catalog & "." & table.Name & " Foreign Keys"
+        Form.ShowStep("Analyzing " & Database.Catalog & "." & table.Name & " Foreign Keys")
         For Each dr In dsTableFKs.Tables("TableFKs").Rows
             Try
                 With dr
@@ -493,7 +493,7 @@ Public Class Project
         Form.TableIndexesAdapter.SelectCommand.CommandText = "sp_MShelpindex '" & Strings.Replace(Table.Name, "'", "''") & "', Null, 1"
         Form.TableIndexesAdapter.Fill(dsTableIXs, "TableIXs")
 
-        Form.statusMessage.Text = "Analyzing " & Database.Catalog & "." & Table.Name & " Indexes"
+        Form.ShowStep("Analyzing " & Database.Catalog & "." & Table.Name & " Indexes")
         ' Each row is one index with up to 16 key columns in IndCol1 to IndCol16. Unused slots are
         ' null.
         For Each dr In dsTableIXs.Tables("TableIXs").Rows
@@ -1124,16 +1124,14 @@ Public Class Project
         DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & ViewInterfaceSource)
         VSDataAccessProject.AddClass("Interfaces\IView.vb", "Code", "Compile", "", False, False, "", "")
 
-        Form.progressGenerate.Value = 0
+        Form.ShowStep(Nothing, 0, Form.progressGenerate.Maximum)
 
         Dim ClassPath As String = ClassOutput
         Dim SqlPath As String = Me.Database.OutputPath
 
         ' One step per table in the loop below plus four fixed steps after it. With 10 tables,
         ' Maximum is 24.
-        Form.progressGenerate.Maximum = (tList.Count * 2) + 4
-        Form.progressGenerate.Value = 0
-        Form.statusMessage.Text = "Starting nGeneration..."
+        Form.ShowStep("Starting nGeneration...", 0, (tList.Count * 2) + 4)
 
         Dim GridData As New DataSet
         [shared] = ""
@@ -1252,7 +1250,7 @@ Public Class Project
                     [shared] += "" & vbTab & vbTab & "Public Shared [" & table1.CollectionName & "] As System.Type = GetType([" & table1.CollectionName & "])" & vbCrLf
                 End If
             End If
-            Form.progressGenerate.Increment(1)
+            Form.ShowStep(Nothing, 1)
         Next
 
         ' In single-table mode the list comes from IsGenerated, which Save persists, so tables
@@ -1285,7 +1283,7 @@ Public Class Project
         GridData.Namespace = RootNamespace
 
         Try
-            Form.statusMessage.Text = "Generating Dataset"
+            Form.ShowStep("Generating Dataset")
             CodeManagement.Append("", ClassOutput & "\Base\" & GridData.DataSetName & ".xsd", Database.Project.VSDataAccessProject, _
                 Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\" & GridData.DataSetName & ".xsd")
             GridData.WriteXmlSchema(ClassOutput & "\Base\" & GridData.DataSetName & ".xsd")
@@ -1296,10 +1294,10 @@ Public Class Project
             ErrorLog.Messages.Add(Ex.Message)
         End Try
 
-        Form.progressGenerate.Increment(1)
+        Form.ShowStep(Nothing, 1)
 
         Try
-            Form.statusMessage.Text = "Generating Typed Dataset"
+            Form.ShowStep("Generating Typed Dataset")
 
             Dim xsdPath As String = ""
             Dim regKey As Microsoft.Win32.RegistryKey
@@ -1377,15 +1375,12 @@ Public Class Project
 
         ' Every AddClass on the data access project has to come before this Close.
         VSDataAccessProject.Close()
-        Form.progressGenerate.Increment(1)
-        Form.statusMessage.Text = "Building Data Access Layer"
+        Form.ShowStep("Building Data Access Layer", 1)
         CodeManagement.Compile(Me, Languages.VBNet, norleZo.nGeneration.WinForm.Enums.ProjectTypes.Data)
-        Form.progressGenerate.Increment(1)
-        Form.statusMessage.Text = "Building Business Logic Layer"
+        Form.ShowStep("Building Business Logic Layer", 1)
         CodeManagement.Compile(Me, Languages.VBNet, norleZo.nGeneration.WinForm.Enums.ProjectTypes.Business)
 
-        Form.progressGenerate.Increment(1)
-        Form.statusMessage.Text = "nGeneration Complete"
+        Form.ShowStep("nGeneration Complete", 1)
 
         Me.Form.IsGenerated = True
         ' Cleared so the next run generates every table unless a table is chosen again.

@@ -137,6 +137,26 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Delegate Sub StepHandler(ByVal message As String, ByVal advance As Integer, ByVal steps As Integer)
+
+    ''' <summary>
+    ''' Shows a step of the analysing or generating thread on the window's own thread, as Mono cannot paint
+    ''' the status bar and the progress bar while another thread changes them: the message (Nothing keeps
+    ''' the text), the bar moved on by advance, and with steps above 0 the bar started again at 0 of steps.
+    ''' </summary>
+    Friend Sub ShowStep(ByVal message As String, Optional ByVal advance As Integer = 0, Optional ByVal steps As Integer = 0)
+        If Me.InvokeRequired Then
+            Me.Invoke(New StepHandler(AddressOf ShowStep), New Object() {message, advance, steps})
+            Exit Sub
+        End If
+        If steps > 0 Then
+            Me.progressGenerate.Maximum = steps
+            Me.progressGenerate.Value = 0
+        End If
+        Me.progressGenerate.Increment(advance)
+        If Not IsNothing(message) Then Me.statusMessage.Text = message
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Managed components are released only on an explicit Dispose, not from the finalizer,

@@ -92,8 +92,6 @@ Public Module UI
     ''' Starts the main window as Main does and closes the solution chooser that it opens.
     ''' </summary>
     Public Function StartMain() As frmMain
-        RemoveHandler Application.ThreadException, AddressOf Unhandled
-        AddHandler Application.ThreadException, AddressOf Unhandled
         Dim main As New frmMain
         Dim chooser As Form = Nothing
         OnShown(Function(f) TypeOf f Is frmProjectView, Sub(f)
@@ -104,16 +102,6 @@ Public Module UI
         Assert.True(WaitFor(Function() Not IsNothing(chooser)))
         Return main
     End Function
-
-    ''' <summary>
-    ''' What Mono does with an exception that a window's message handler lets through when no handler is set, as
-    ''' under the runner: write it and close every window. A paint that fails in Mono's GDI+, as one now and then
-    ''' does while the generating thread updates the status bar and progress from its own thread, is only written.
-    ''' </summary>
-    Private Sub Unhandled(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
-        Console.WriteLine(e.Exception)
-        If Not e.Exception.StackTrace.Contains("WmPaint") Then Application.Exit()
-    End Sub
 
     ''' <summary>
     ''' Puts an xdg-open first on PATH that writes down the addresses it is handed; returns the file it writes.
