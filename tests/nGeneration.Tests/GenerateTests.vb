@@ -148,6 +148,7 @@ Public Class GenerateTests
         Assert.True(File.Exists(Output("Business/bin/Shop.Business.dll")))
         Assert.False(File.Exists(Output("Business/bin/Shop.Data.pdb")))
         Assert.Equal("Error Log", main.dockErrors.Text)
+        Assert.Equal("nGeneration Complete", main.statusMessage.Text)
         Close(main)
     End Sub
 
