@@ -83,6 +83,7 @@ namespace norleZo.nSafe {
 					frmDatabase = null;
 					return OpenDatabase(source, username, password);
 				}
+				frmDatabase.Dispose();
 				return null;
 			}
 			return vssDatabase;
@@ -112,7 +113,7 @@ namespace norleZo.nSafe {
 			try {
 
 				source = source.Replace("/", @"\");
-				VSSItem _Item = vssDatabase.get_VSSItem(source, false);
+				VSSItem _Item = vssDatabase.get_VSSItem(source, deleted);
 				Item item = new Item();
 				item.Fill(_Item);
 
@@ -120,9 +121,8 @@ namespace norleZo.nSafe {
 
 			} catch (Exception ex) {
 				MessageBox.Show(ex.Message);
+				throw;
 			}
-
-			return null;
 
 		}
 

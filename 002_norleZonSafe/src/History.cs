@@ -16,8 +16,7 @@ namespace norleZo.nSafe {
 		}
 
 		internal void Serialize() {
-			Stream s = File.OpenWrite(path+@"\"+"nSafeHistory.xml");
-			if (s != null) {
+			using (Stream s = File.Create(path+@"\"+"nSafeHistory.xml")) {
 				XmlSerializer ser = new XmlSerializer(this.GetType(), new XmlRootAttribute("nSafeHistory"));
 				ser.Serialize(s, this);
 				s.Close();
@@ -28,8 +27,7 @@ namespace norleZo.nSafe {
 			History History = new History();
 
 			try {
-				Stream s = File.OpenRead(path+@"\"+"nSafeHistory.xml");
-				if (s != null) {
+				using (Stream s = File.OpenRead(path+@"\"+"nSafeHistory.xml")) {
 					XmlSerializer ser = new XmlSerializer(new History().GetType(), new XmlRootAttribute("nSafeHistory"));
 					History = (History)ser.Deserialize(s);
 					s.Close();
@@ -55,6 +53,7 @@ namespace norleZo.nSafe {
 	public class HistoryDatabase {
 		public string Source;
 		public string Name;
+		[XmlIgnore]
 		public string Password;
 		public string Username;
 

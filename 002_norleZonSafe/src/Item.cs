@@ -380,8 +380,8 @@ namespace norleZo.nSafe
 					return File.OpenRead(output);
 				}
 			}
-			// Null means the dialog was closed with no target, and the dialog is not disposed on
-			// this path.
+			// Null means the dialog was closed with no target.
+			get.Dispose();
 			return null;
 		}
 	}

@@ -103,6 +103,15 @@ namespace norleZo.nSafe.Tests {
 		}
 
 		[Fact]
+		public void AMissingItemIsShownAndThrown() {
+			Database database = new Database();
+			bool shown = false;
+			OnDialog<Form>(form => { shown = true; form.Close(); });
+			Assert.Throws<FileNotFoundException>(() => database.Item("$/Proj/none.txt"));
+			Assert.True(shown);
+		}
+
+		[Fact]
 		public void AFileHasNoItems() {
 			Item file = AddFile(new Database(), "a.txt", "A");
 			Assert.Throws<StructureException>(() => file.Items);

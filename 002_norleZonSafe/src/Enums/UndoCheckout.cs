@@ -15,7 +15,7 @@ namespace norleZo.nSafe.Enums
 		/// Deletes the source file in the working folder after UndoCheckout is finished. This deletion occurs whether or not the working folder
 		/// was set explicitly or by default when the item was checked out. 
 		/// </summary>
-		DeleteLocal = (1<<18),
+		DeleteLocal = (1<<19),
 		/// <summary>
 		/// Does not replace the local file with SourceSafe's version, even if the user rolls back to a previous version when replacing.
 		/// </summary>
