@@ -400,6 +400,8 @@ Public Class Project
         Form.TableForeignKeysAdapter.Fill(dsTableFKs, "TableFKs")
 
         Form.ShowStep("Analyzing " & Database.Catalog & "." & table.Name & " Foreign Keys")
+        ' Cleared first so a re-analysis does not add the keys again.
+        table.ForeignKeys.Clear()
         For Each dr In dsTableFKs.Tables("TableFKs").Rows
             Try
                 With dr
@@ -428,8 +430,8 @@ Public Class Project
                             Dim PrimaryColumn As Column = table.Columns(.Item("cRefCol1"))
 
                             PrimaryColumn.IsParent = True
-                            PrimaryColumn.ChildColumns.Add(PrimaryColumn)
-                            PrimaryColumn.ChildTables.Add(fk.PrimaryTable)
+                            PrimaryColumn.ChildColumns.Add(fk.ForeignTable.Columns(.Item("cKeyCol1")))
+                            PrimaryColumn.ChildTables.Add(fk.ForeignTable)
 
                             fk.ReferenceColumn = PrimaryColumn
 

@@ -28,6 +28,8 @@ Public Class AnalyzeTests
         ' Orders -> Customers from both sides, and the self reference.
         Assert.Same(customers, tables("Orders").Columns("CustomerID").ParentTable)
         Assert.Contains(customers.ForeignKeys.Cast(Of ForeignKey)(), Function(fk) fk.Name = "FK_Orders_Customers")
+        Assert.Contains(tables("Orders").Columns("CustomerID"), customers.Columns("CustomerID").ChildColumns.Cast(Of Column)())
+        Assert.Contains(tables("Orders"), customers.Columns("CustomerID").ChildTables.Cast(Of Table)())
         Assert.Same(customers.Columns("CustomerID"), customers.Columns("ReferredBy").ParentColumn)
         Assert.Equal("Email", customers.Constraints("UQ_Customers_Email").Columns(0).Name)
         Assert.True(customers.Columns("Email").IsUnique And Not customers.Columns("Notes").IsUnique)
@@ -124,6 +126,7 @@ Public Class AnalyzeTests
         SampleDatabase.Analyzed(main)
         Assert.Same(customers, main.frmProjectView.CurrentProject.Database.Tables("Customers"))
         Assert.Equal("Client", customers.ClassName)
+        Assert.Single(customers.ForeignKeys.Cast(Of ForeignKey)(), Function(fk) fk.Name = "FK_Orders_Customers")
         SampleDatabase.CloseWithoutSaving(main)
     End Sub
 
