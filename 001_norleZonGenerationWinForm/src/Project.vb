@@ -1065,9 +1065,9 @@ Public Class Project
         VSDatabaseProject.Open()
 
         'Write out the base classes
-        Dim DataAccessSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\DataAccess.vb"), DataNamespace & IIf(BusinessNamespace <> "", ".Base", "Base"), DataName)
-        ' With the default namespaces, the namespace formatted in is Data.Base. With
-        ' BusinessNamespace empty, it is DataBase.
+        Dim DataAccessSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\DataAccess.vb"), DataNamespace & ".Base", DataName)
+        ' With the default namespaces, the namespace formatted in is Data.Base, the one that
+        ' ActivatorTypes and the typed dataset use too.
         CodeManagement.Save(DataAccessSource, ClassOutput & "\Base\DataAccess.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\DataAccess.vb")
         ' Each base file is saved to disk, appended to DataProjectSource for the compile, and

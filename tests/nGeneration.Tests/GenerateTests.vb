@@ -194,6 +194,16 @@ Public Class GenerateTests
     End Sub
 
     <Fact()> _
+    Public Sub AnEmptyBusinessNamespaceBuildsTheDataLayer()
+        Dim main As frmMain = Analyzed("One File", "Debug")
+        main.frmProjectView.CurrentProject.BusinessNamespace = ""
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.NotNull(Load(Output("Data/bin/Shop.Data.dll")).GetType("Data.Base.DataAccess", True))
+        Close(main)
+    End Sub
+
+    <Fact()> _
     Public Sub AMissingOutputPathStopsWithItsMessage()
         Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
         main.frmProjectView.CurrentProject.ClassOutput = ""
