@@ -326,7 +326,9 @@ Public Class Project
             table.DataTable = New DataTable(table.Name)
             tableadapter.Fill(table.DataTable)
         Catch Ex As Exception
-            ' If either query fails, the column list stays as it was.
+            ' If either query fails, the column list stays as it was and the error goes to the
+            ' message log.
+            MessageLog.Messages.Add(Ex.Message)
             Return table
         End Try
 
@@ -557,9 +559,9 @@ Public Class Project
                 End If
 
                 If Not IsNothing(ix) Then
-                    ' Only an index with at least one collected column becomes a Constraint.
-                    ' Generate turns these into named UniqueConstraints on the dataset.
-                    If ix.Columns.Count > 0 Then
+                    ' Only an index with at least one collected column becomes a Constraint, added
+                    ' once. Generate turns these into named UniqueConstraints on the dataset.
+                    If ix.Columns.Count > 0 And Not Table.Constraints.Contains(ix) Then
                         Table.Constraints.Add(ix)
                     End If
                 End If
@@ -574,7 +576,8 @@ Public Class Project
     ''' <summary>
     ''' Loads project settings from the solution file at Src. Every Project element is read into
     ''' this one object, so with several, the last one's values remain. Any error, such as a missing
-    ''' required attribute or a malformed ID, is swallowed and leaves only the fields read so far.
+    ''' required attribute or a malformed ID, is shown in a message box and leaves only the fields
+    ''' read so far.
     ''' </summary>
     Public Sub Open()
         If Src <> "" Then
@@ -672,6 +675,7 @@ Public Class Project
                 Next
 
             Catch Ex As Exception
+                MsgBox(Ex.Message, MsgBoxStyle.Exclamation, "Invalid Solution")
             Finally
                 Me.IsChanged = False
             End Try
