@@ -98,6 +98,7 @@ Public Class frmSource
                 For i = 1 To objDMOServer.Databases.Count
                     cboCatalogs.Items.Add(objDMOServer.Databases.Item(i).Name)
                 Next
+                objDMOServer.DisConnect()
 
                 If cboCatalogs.Items.Count > 0 Then
                     ' Setting Text raises cboCatalogs_TextChanged, which stores the first
@@ -109,6 +110,7 @@ Public Class frmSource
                 MsgBox(exp.Message, MsgBoxStyle.Critical, "Connection Error")
             End Try
         Catch exp As Exception
+            MsgBox(exp.Message, MsgBoxStyle.Critical, "Connection Error")
         End Try
 
 

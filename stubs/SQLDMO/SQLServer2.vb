@@ -58,6 +58,13 @@ Public Class SQLServer2
         End Using
         Me._Databases = databases
     End Sub
+
+    ''' <summary>
+    ''' Ends the connection that Connect made. Connect here has already closed its connection once it read the
+    ''' databases, so there is nothing left to close.
+    ''' </summary>
+    Public Sub DisConnect()
+    End Sub
 End Class
 
 ''' <summary>
