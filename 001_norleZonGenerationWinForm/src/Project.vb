@@ -326,7 +326,9 @@ Public Class Project
             table.DataTable = New DataTable(table.Name)
             tableadapter.Fill(table.DataTable)
         Catch Ex As Exception
-            ' If either query fails, the column list stays as it was.
+            ' If either query fails, the column list stays as it was and the error goes to the
+            ' message log.
+            MessageLog.Messages.Add(Ex.Message)
             Return table
         End Try
 
@@ -400,6 +402,8 @@ Public Class Project
         Form.TableForeignKeysAdapter.Fill(dsTableFKs, "TableFKs")
 
         Form.ShowStep("Analyzing " & Database.Catalog & "." & table.Name & " Foreign Keys")
+        ' Cleared first so a re-analysis does not add the keys again.
+        table.ForeignKeys.Clear()
         For Each dr In dsTableFKs.Tables("TableFKs").Rows
             Try
                 With dr
@@ -428,8 +432,8 @@ Public Class Project
                             Dim PrimaryColumn As Column = table.Columns(.Item("cRefCol1"))
 
                             PrimaryColumn.IsParent = True
-                            PrimaryColumn.ChildColumns.Add(PrimaryColumn)
-                            PrimaryColumn.ChildTables.Add(fk.PrimaryTable)
+                            PrimaryColumn.ChildColumns.Add(fk.ForeignTable.Columns(.Item("cKeyCol1")))
+                            PrimaryColumn.ChildTables.Add(fk.ForeignTable)
 
                             fk.ReferenceColumn = PrimaryColumn
 
@@ -555,9 +559,9 @@ Public Class Project
                 End If
 
                 If Not IsNothing(ix) Then
-                    ' Only an index with at least one collected column becomes a Constraint.
-                    ' Generate turns these into named UniqueConstraints on the dataset.
-                    If ix.Columns.Count > 0 Then
+                    ' Only an index with at least one collected column becomes a Constraint, added
+                    ' once. Generate turns these into named UniqueConstraints on the dataset.
+                    If ix.Columns.Count > 0 And Not Table.Constraints.Contains(ix) Then
                         Table.Constraints.Add(ix)
                     End If
                 End If
@@ -572,7 +576,8 @@ Public Class Project
     ''' <summary>
     ''' Loads project settings from the solution file at Src. Every Project element is read into
     ''' this one object, so with several, the last one's values remain. Any error, such as a missing
-    ''' required attribute or a malformed ID, is swallowed and leaves only the fields read so far.
+    ''' required attribute or a malformed ID, is shown in a message box and leaves only the fields
+    ''' read so far.
     ''' </summary>
     Public Sub Open()
         If Src <> "" Then
@@ -670,6 +675,7 @@ Public Class Project
                 Next
 
             Catch Ex As Exception
+                MsgBox(Ex.Message, MsgBoxStyle.Exclamation, "Invalid Solution")
             Finally
                 Me.IsChanged = False
             End Try
@@ -1063,9 +1069,9 @@ Public Class Project
         VSDatabaseProject.Open()
 
         'Write out the base classes
-        Dim DataAccessSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\DataAccess.vb"), DataNamespace & IIf(BusinessNamespace <> "", ".Base", "Base"), DataName)
-        ' With the default namespaces, the namespace formatted in is Data.Base. With
-        ' BusinessNamespace empty, it is DataBase.
+        Dim DataAccessSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\DataAccess.vb"), DataNamespace & ".Base", DataName)
+        ' With the default namespaces, the namespace formatted in is Data.Base, the one that
+        ' ActivatorTypes and the typed dataset use too.
         CodeManagement.Save(DataAccessSource, ClassOutput & "\Base\DataAccess.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\DataAccess.vb")
         ' Each base file is saved to disk, appended to DataProjectSource for the compile, and
