@@ -461,7 +461,7 @@ Public Class Project
                             Dim PrimaryColumn As Column = table.Columns(.Item("cRefCol1"))
 
                             PrimaryColumn.IsParent = True
-                            PrimaryColumn.ChildColumns.Add(PrimaryColumn)
+                            PrimaryColumn.ChildColumns.Add(table.Columns(.Item("cKeyCol1")))
                             PrimaryColumn.ChildTables.Add(fk.PrimaryTable)
 
                             fk.ReferenceColumn = PrimaryColumn
