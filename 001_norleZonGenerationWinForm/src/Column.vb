@@ -95,7 +95,8 @@ Public Class Column
             ' A foreign-key column drops its ID suffix so the property can hold the parent object,
             ' e.g. Customer_ID gives Customer. This happens only when neither table is a
             ' collection and either the project is unchanged since creation or the column is new.
-            If IsChild AndAlso Not ParentTable.IsCollection AndAlso Not Table.IsCollection AndAlso ((Table.Database.Project.CreatedOn = Table.Database.Project.UpdatedOn) = True Or IsNew = True) Then
+            ' Only the name made from the column's Name is stripped, so BidID gives Bid once.
+            If IsChild AndAlso _PropertyName = CodeManagement.CleanName(Name, Languages.VBNet) AndAlso Not ParentTable.IsCollection AndAlso Not Table.IsCollection AndAlso ((Table.Database.Project.CreatedOn = Table.Database.Project.UpdatedOn) = True Or IsNew = True) Then
                 If _PropertyName.ToUpper.EndsWith("_ID") Then
                     _PropertyName = _PropertyName.Substring(0, _PropertyName.Length - 3)
                 ElseIf _PropertyName.ToUpper.EndsWith("ID") Then
@@ -170,9 +171,9 @@ Public Class Column
                 Case "smallmoney"
                     Return "Decimal"
                 Case "float"
-                    Return "Single"
-                Case "real"
                     Return "Double"
+                Case "real"
+                    Return "Single"
                 Case "datetime"
                     Return "Date"
                 Case "smalldatetime"

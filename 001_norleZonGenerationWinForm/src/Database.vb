@@ -193,7 +193,7 @@ Public Class Database
                     ElseIf tXMLNodeChild.Name = "StoredProcedure" Then
 
                         Dim tSPType As String
-                        Dim tSP As StoredProcedure
+                        Dim tSP As StoredProcedure = Nothing
 
                         If tXMLNodeChild.Attributes("Name").Value <> "" Then
 
@@ -213,12 +213,13 @@ Public Class Database
                                 tSP = tTable.StoredProcedures(StoredProcedureTypes.Search)
                             End If
 
-                            tSP.Name = tXMLNodeChild.Attributes("Name").Value
+                            If Not IsNothing(tSP) Then tSP.Name = tXMLNodeChild.Attributes("Name").Value
 
                         End If
 
-                        ' Generate is required on every StoredProcedure node.
-                        If tXMLNodeChild.Attributes("Generate").Value <> "" Then
+                        ' Generate is required on every StoredProcedure node. A node with no Name or
+                        ' with a Type not listed above names no procedure and is passed over.
+                        If Not IsNothing(tSP) AndAlso tXMLNodeChild.Attributes("Generate").Value <> "" Then
                             tSP.Generate = CType(tXMLNodeChild.Attributes("Generate").Value, Boolean)
                         End If
                     End If
@@ -234,7 +235,7 @@ Public Class Database
 
     ''' <summary>
     ''' Returns the text of every generated class and collection file, followed by
-    ''' ActivatorTypes.vb.
+    ''' ActivatorTypes, each a .vb or .cs file after the class language.
     ''' </summary>
     Public Function GenerateBusiness(ByRef progress As ProgressBar, ByRef status As StatusBarPanel, Optional ByVal overwrite As Boolean = False) As String
 
@@ -274,6 +275,7 @@ Public Class Database
         Dim pTemplateProperty As String = ""
         Dim pTemplatePropertyNew As String = ""
         Dim pProperties As String = ""
+        Dim pExtension As String = ".vb"
 
         If Me.Project.ClassLanguage = Languages.VBNet Then
             pTemplateCollection = CodeManagement.GetTemplate("Classes\VB .Net\Business\Collection.vb")
@@ -285,6 +287,7 @@ Public Class Database
             pTemplateClass = CodeManagement.GetTemplate("Classes\CSharp\Business\Class.cs")
             pTemplatePropertyNew = CodeManagement.GetTemplate("Classes\CSharp\Business\Properties\New.cs")
             pTemplateProperty = CodeManagement.GetTemplate("Classes\CSharp\Business\Properties\NewID.cs")
+            pExtension = ".cs"
         End If
 
         Me.Project.VSBusinessLogicProject.Open()
@@ -383,42 +386,47 @@ Public Class Database
                     ' An existing collection file is checked out first. Search parameters and the
                     ' overload are then inserted at their named markers before the region is
                     ' regenerated.
-                    If File.Exists(Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb") Then
-                        Me.Project.VSBusinessLogicProject.SourceControl.Checkout(Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb", pTable.CollectionName & ".vb")
-                        CodeManagement.Insert(pSearchParameters, Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb", "", "SearchParameters")
-                        CodeManagement.Insert(pParameterList, Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb", "", "SearchOverload")
+                    If File.Exists(Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension) Then
+                        Me.Project.VSBusinessLogicProject.SourceControl.Checkout(Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension, pTable.CollectionName & pExtension)
+                        CodeManagement.Insert(pSearchParameters, Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension, "", "SearchParameters")
+                        CodeManagement.Insert(pParameterList, Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension, "", "SearchOverload")
                     End If
 
                 End If
 
                 ' An existing class file is left untouched unless overwrite is True, so hand edits
                 ' survive regeneration.
-                If File.Exists(Me.Project.BusinessOutput & "\" & pTable.ClassName & ".vb") = False Or overwrite = True Then
-                    CodeManagement.Save(String.Format(pTemplateClass, Me.Project.BusinessNamespace, pTable.ClassName, Me.Project.DataNamespace & "." & pTable.ClassName, pObjects & vbNewLine & vbNewLine & pProperties), Me.Project.BusinessOutput & "\" & pTable.ClassName & ".vb", Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.ClassName & ".vb")
+                If File.Exists(Me.Project.BusinessOutput & "\" & pTable.ClassName & pExtension) = False Or overwrite = True Then
+                    CodeManagement.Save(String.Format(pTemplateClass, Me.Project.BusinessNamespace, pTable.ClassName, Me.Project.DataNamespace & "." & pTable.ClassName, pObjects & vbNewLine & vbNewLine & pProperties), Me.Project.BusinessOutput & "\" & pTable.ClassName & pExtension, Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.ClassName & pExtension)
                 End If
-                If File.Exists(Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb") = False Or overwrite = True Then
-                    CodeManagement.Save(String.Format(pTemplateCollection, Me.Project.BusinessNamespace, pTable.CollectionName, Me.Project.DataNamespace & "." & pTable.CollectionName, pTable.ClassName, pSearchParameters, pParameterList, Me.Project.DataNamespace), Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb", Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.CollectionName & ".vb")
+                If File.Exists(Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension) = False Or overwrite = True Then
+                    CodeManagement.Save(String.Format(pTemplateCollection, Me.Project.BusinessNamespace, pTable.CollectionName, Me.Project.DataNamespace & "." & pTable.CollectionName, pTable.ClassName, pSearchParameters, pParameterList, Me.Project.DataNamespace), Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension, Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.CollectionName & pExtension)
                 Else
                     ' An existing collection file keeps everything outside the "nGeneration 1.0
                     ' Generated Code" region. Only that region is replaced.
-                    CodeManagement.Replace(String.Format(pTemplateCollection, Me.Project.BusinessNamespace, pTable.CollectionName, Me.Project.DataNamespace & "." & pTable.CollectionName, pTable.ClassName, pSearchParameters, pParameterList, Me.Project.DataNamespace), Me.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb", "#Region "" nGeneration 1.0 Generated Code """, "#End Region", Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.CollectionName & ".vb")
+                    CodeManagement.Replace(String.Format(pTemplateCollection, Me.Project.BusinessNamespace, pTable.CollectionName, Me.Project.DataNamespace & "." & pTable.CollectionName, pTable.ClassName, pSearchParameters, pParameterList, Me.Project.DataNamespace), Me.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension, "#Region "" nGeneration 1.0 Generated Code """, "#End Region", Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/" & pTable.CollectionName & pExtension)
                 End If
 
                 ' Each generated class and collection type is registered with
                 ' DataNamespace.Base.ActivatorTypes, indented by four tabs.
-                pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = GetType([" & pTable.ClassName & "])" & vbNewLine
-                pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = GetType([" & pTable.CollectionName & "])" & vbNewLine
+                If Me.Project.ClassLanguage = Languages.VBNet Then
+                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = GetType([" & pTable.ClassName & "])" & vbNewLine
+                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = GetType([" & pTable.CollectionName & "])" & vbNewLine
+                Else
+                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = typeof(" & pTable.ClassName & ");" & vbNewLine
+                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = typeof(" & pTable.CollectionName & ");" & vbNewLine
+                End If
 
-                Me.Project.VSBusinessLogicProject.AddClass(pTable.ClassName & ".vb", "Code", "Compile", "", False, False, "", "")
-                Me.Project.VSBusinessLogicProject.AddClass(pTable.CollectionName & ".vb", "Code", "Compile", "", False, False, "", "")
+                Me.Project.VSBusinessLogicProject.AddClass(pTable.ClassName & pExtension, "Code", "Compile", "", False, False, "", "")
+                Me.Project.VSBusinessLogicProject.AddClass(pTable.CollectionName & pExtension, "Code", "Compile", "", False, False, "", "")
 
                 ' Files are read back from disk, so the returned code holds the kept file's
                 ' content when it was not rewritten.
-                Dim pStreamReader As New System.IO.StreamReader(pTable.Database.Project.BusinessOutput & "\" & pTable.ClassName & ".vb")
+                Dim pStreamReader As New System.IO.StreamReader(pTable.Database.Project.BusinessOutput & "\" & pTable.ClassName & pExtension)
                 pCode &= vbNewLine & vbNewLine & pStreamReader.ReadToEnd
                 pStreamReader.Close()
 
-                pStreamReader = New System.IO.StreamReader(pTable.Database.Project.BusinessOutput & "\" & pTable.CollectionName & ".vb")
+                pStreamReader = New System.IO.StreamReader(pTable.Database.Project.BusinessOutput & "\" & pTable.CollectionName & pExtension)
                 pCode &= vbNewLine & vbNewLine & pStreamReader.ReadToEnd
                 pStreamReader.Close()
 
@@ -430,16 +438,20 @@ Public Class Database
 
         Next
 
-        pTemplateActivators = CodeManagement.GetTemplate("Classes\VB .Net\Business\ActivatorTypes.vb")
-        ' ActivatorTypes.vb is rewritten on every run. It lists only the tables generated in this
+        If Me.Project.ClassLanguage = Languages.VBNet Then
+            pTemplateActivators = CodeManagement.GetTemplate("Classes\VB .Net\Business\ActivatorTypes.vb")
+        Else
+            pTemplateActivators = CodeManagement.GetTemplate("Classes\CSharp\Business\ActivatorTypes.cs")
+        End If
+        ' ActivatorTypes is rewritten on every run. It lists only the tables generated in this
         ' run.
-        CodeManagement.Save(String.Format(pTemplateActivators, Me.Project.BusinessNamespace & ".Base", pTypeActivators), Me.Project.BusinessOutput & "\Base\ActivatorTypes.vb", Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/Base/ActivatorTypes.vb")
+        CodeManagement.Save(String.Format(pTemplateActivators, Me.Project.BusinessNamespace & ".Base", pTypeActivators), Me.Project.BusinessOutput & "\Base\ActivatorTypes" & pExtension, Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/Base/ActivatorTypes" & pExtension)
 
-        Dim pStreamReader2 As New System.IO.StreamReader(Me.Project.BusinessOutput & "\Base\ActivatorTypes.vb")
+        Dim pStreamReader2 As New System.IO.StreamReader(Me.Project.BusinessOutput & "\Base\ActivatorTypes" & pExtension)
         pCode &= vbNewLine & vbNewLine & pStreamReader2.ReadToEnd
         pStreamReader2.Close()
 
-        Me.Project.VSBusinessLogicProject.AddClass("Base\ActivatorTypes.vb", "Code", "Compile", "", False, False, "", "")
+        Me.Project.VSBusinessLogicProject.AddClass("Base\ActivatorTypes" & pExtension, "Code", "Compile", "", False, False, "", "")
 
         Me.Project.VSBusinessLogicProject.Close()
 

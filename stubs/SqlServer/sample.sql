@@ -49,3 +49,32 @@ GO
 CREATE VIEW dbo.ProductList AS
 SELECT ProductID, Name, Price FROM dbo.Products
 GO
+
+-- A second database: float and real columns, and a foreign key column whose name still ends in "id" once its
+-- ID is dropped (BidID gives Bid).
+CREATE DATABASE Auction
+GO
+USE Auction
+GO
+
+CREATE TABLE dbo.Lots (
+	LotID int IDENTITY (1, 1) NOT NULL PRIMARY KEY,
+	Title nvarchar (50) NOT NULL,
+	Weight float NULL,
+	Rating real NULL
+)
+GO
+
+CREATE TABLE dbo.Bids (
+	BidID int IDENTITY (1, 1) NOT NULL PRIMARY KEY,
+	LotID int NOT NULL REFERENCES dbo.Lots (LotID),
+	Amount money NOT NULL
+)
+GO
+
+CREATE TABLE dbo.Payments (
+	PaymentID int IDENTITY (1, 1) NOT NULL PRIMARY KEY,
+	BidID int NOT NULL REFERENCES dbo.Bids (BidID),
+	Paid datetime NOT NULL DEFAULT (getdate())
+)
+GO

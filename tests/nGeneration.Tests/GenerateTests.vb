@@ -18,8 +18,8 @@ Public Class GenerateTests
     ''' folder, with an empty VS database project whose Create Scripts folder takes the scripts. The paths are in
     ''' the form that the dialogs give here, or in the Windows form without a drive when separator is "\".
     ''' </summary>
-    Private Function Analyzed(ByVal format As String, ByVal configuration As String, Optional ByVal separator As String = "/") As frmMain
-        Dim main As frmMain = Db.Analyze()
+    Private Function Analyzed(ByVal format As String, ByVal configuration As String, Optional ByVal separator As String = "/", Optional ByVal catalog As String = SampleDatabase.Catalog) As frmMain
+        Dim main As frmMain = Db.Analyze(catalog:=catalog)
         Dim project As Project = main.frmProjectView.CurrentProject
         Dim folder As String = Me.Folder.Replace("/", separator) & separator
         project.ClassOutput = folder & "Data"
@@ -164,6 +164,39 @@ Public Class GenerateTests
         Assert.Equal(2, Procedures(Output("Sample/Create Scripts/ProductList.sql")))
         Assert.True(File.Exists(Output("Data/Customer.vb")))
         Assert.False(Directory.Exists(Output("Data/bin")))
+        Close(main)
+    End Sub
+
+    ''' <summary>
+    ''' The Auction database of sample.sql: a float column is a Double and a real one a Single, and the foreign key
+    ''' column BidID gives the property Bid, however often generating reads it.
+    ''' </summary>
+    <Fact()> _
+    Public Sub FloatAndRealColumnsAndAForeignKeyStillEndingInIdWithoutItsIdBuild()
+        Dim main As frmMain = Analyzed("One File", "Debug", catalog:="Auction")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.Equal("Error Log", main.dockErrors.Text)
+        Dim data As Reflection.Assembly = Load(Output("Data/bin/Shop.Data.dll"))
+        Assert.Equal(GetType(Double), data.GetType("Data.Lot", True).GetProperty("Weight").PropertyType)
+        Assert.Equal(GetType(Single), data.GetType("Data.Lot", True).GetProperty("Rating").PropertyType)
+        Assert.Equal("Data.Bid", data.GetType("Data.Payment", True).GetProperty("Bid").PropertyType.FullName)
+        Close(main)
+    End Sub
+
+    ''' <summary>
+    ''' A solution whose class language is C#, as its file's ClassLanguage sets it, gets its business classes and
+    ''' their ActivatorTypes as .cs files (No Build: only Visual Basic is compiled).
+    ''' </summary>
+    <Fact()> _
+    Public Sub ACSharpSolutionWritesItsBusinessClassesAsCSharpFiles()
+        Dim main As frmMain = Analyzed("One File", "No Build")
+        main.frmProjectView.CurrentProject.ClassLanguage = Languages.CSharp
+        UI.ClickMenu(main, "&Project", "Build Project")
+        Generated(main)
+        Assert.Contains("public class Customer", File.ReadAllText(Output("Business/Customer.cs")))
+        Assert.False(File.Exists(Output("Business/Customer.vb")))
+        Assert.Contains("Data.Base.ActivatorTypes.Customer = typeof(Customer);", File.ReadAllText(Output("Business/Base/ActivatorTypes.cs")))
         Close(main)
     End Sub
 

@@ -30,17 +30,17 @@ Public Class SampleDatabase
 
     ''' <summary>
     ''' A main window as Main starts it (the chooser it opens is closed), holding a new solution as the chooser's
-    ''' Create makes it, set to the sample database as the connection dialog sets it, analyzed through
+    ''' Create makes it, set to the sample database (or another of sample.sql) as the connection dialog sets it, analyzed through
     ''' frmMain.Connect. Returns once AnalyzeComplete has run; the Project Properties dialog that it opens for a new
     ''' solution is closed. The caller closes the window (CloseWithoutSaving).
     ''' </summary>
-    Public Function Analyze(Optional ByVal password As String = Password) As frmMain
+    Public Function Analyze(Optional ByVal password As String = Password, Optional ByVal catalog As String = Catalog) As frmMain
         Dim main As frmMain = UI.StartMain()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "nGeneration-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         main.frmProjectView.CurrentProject = main.frmProjectView.Projects.Create("Sample", Languages.VBNet, Path.Combine(folder, "Sample.xml"))
         main.frmSource.cboServers.Text = Server
-        main.frmSource.cboCatalogs.Text = Catalog
+        main.frmSource.cboCatalogs.Text = catalog
         main.frmSource.rdoSQLAuth.Checked = True
         main.frmSource.txtLogin.Text = Login
         main.frmSource.txtPassword.Text = password

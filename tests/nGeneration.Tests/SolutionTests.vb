@@ -229,6 +229,11 @@ Public Class SolutionTests
         UI.ClickMenu(main, "&File", "&Save")
         Assert.False(project.IsChanged)
         CloseMain(main)
+        ' A procedure of a type that this version does not know is passed over.
+        Dim saved As Xml.XmlDocument = Xml(project.Src)
+        Dim procedure As Xml.XmlElement = saved.SelectSingleNode("//Table[@Name='Customers']/StoredProcedure")
+        procedure.ParentNode.InsertBefore(procedure.CloneNode(False), procedure).Attributes("Type").Value = "Deactivate"
+        saved.Save(project.Src)
 
         main = New frmMain
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
