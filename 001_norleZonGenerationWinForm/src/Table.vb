@@ -509,9 +509,8 @@ Public Class Table
                         [Set] = [Set] & vbTab & vbTab & vbTab & vbTab & vbTab & "End If"
                     End If
                     If (column.IsPrimaryKey) Then
-                        ' PrimaryKey ends as the last key column in column order. Writable
-                        ' tables must have one: its PropertyName is read for the Save template
-                        ' below.
+                        ' PrimaryKey ends as the last key column in column order. Its
+                        ' PropertyName, or "" without a key, goes to the Save template below.
                         PrimaryKey = column
                     End If
                 Next
@@ -524,18 +523,17 @@ Public Class Table
 
                         ''Find the left and right keys
                         For Each column As Column In ForeignKey.ForeignTable.Columns
-                            If (column.ParentTable.Name = Me.Name And column.IsPrimaryKey = True) Then
+                            If (column.IsPrimaryKey = True AndAlso column.ParentTable.Name = Me.Name) Then
                                 ' When both link keys point back to this table (a self-join),
                                 ' the first fills LeftKey and the second RightKey.
                                 If (IsNothing(LeftKey)) Then LeftKey = column Else RightKey = column
-                            ElseIf (column.IsPrimaryKey = True And column.ParentTable.Name <> Me.Name) Then
+                            ElseIf (column.IsPrimaryKey = True AndAlso column.ParentTable.Name <> Me.Name) Then
                                 RightKey = column
                             End If
                             If (IsNothing(LeftKey) = False And IsNothing(RightKey) = False) Then Exit For
                         Next
 
-                        ' Self-joining link tables get no table-create text. The keys are only
-                        ' cleared inside this block.
+                        ' Self-joining link tables get no table-create text.
                         If (RightKey.ParentTable.Name <> Me.Name) Then
                             Dim RightColumn, LeftColumn As String
 
@@ -550,20 +548,22 @@ Public Class Table
                             TableCreateText = String.Format(TableCreateText, RightKey.ParentTable.CollectionName, RightKey.Table.StoredProcedures(StoredProcedureTypes.Insert).Name, LeftKey.ParentColumn.PropertyName, RightColumn, RightKey.ParentTable.ClassName, RightKey.ParentColumn.PropertyName, LeftColumn, RightKey.Table.StoredProcedures(StoredProcedureTypes.Delete).Name)
                             TableCreateString = TableCreateString & TableCreateText
                             TableCreateText = ""
-                            ' Locals declared inside a VB loop body without an initializer
-                            ' keep their value from the previous pass. Both keys are cleared
-                            ' here for that reason. Without it, the next link table's column
-                            ' scan would start with both keys already set, and the Exit For
-                            ' above would fire on its first column.
-                            LeftKey = Nothing
-                            RightKey = Nothing
                         End If
+                        ' Locals declared inside a VB loop body without an initializer
+                        ' keep their value from the previous pass. Both keys are cleared
+                        ' here for that reason, self-joins included. Without it, the next link
+                        ' table's column scan would start with both keys already set, and the
+                        ' Exit For above would fire on its first column.
+                        LeftKey = Nothing
+                        RightKey = Nothing
                     End If
                 Next
 
 
+                Dim PrimaryKeyName As String = ""
+                If (Not IsNothing(PrimaryKey)) Then PrimaryKeyName = PrimaryKey.PropertyName
                 SaveText = CodeManagement.GetTemplate("Classes\VB .Net\Templates\Save.vb")
-                SaveText = String.Format(SaveText, [Set], PrimaryKey.PropertyName, TableCreateString)
+                SaveText = String.Format(SaveText, [Set], PrimaryKeyName, TableCreateString)
 
             End If
 
@@ -787,7 +787,7 @@ Public Class Table
                             PropertyMapping &= CodeManagement.GetTemplate("Classes\VB .Net\Properties\Collection.vb")
                             If (foreignKey.KeyColumn.Table.Name = Me.Name) Then
                                 Dim checkAgainst As String = "IsDBNull(Enums." & Me.ClassName & ".Fields.[" & foreignKey.KeyColumn.PropertyName & "]) = False"
-                                Dim loadParamText As String = "                    _" & foreignKey.ReferenceColumn.Table.CollectionName & ".DataAdapter.SelectCommand.Parameters.Add(""@" & CleanName(foreignKey.KeyColumn.Name, Languages.VBNet) & """, Me." & foreignKey.KeyColumn.Table.Name & ")"
+                                Dim loadParamText As String = "                    _" & foreignKey.ReferenceColumn.Table.CollectionName & ".DataAdapter.SelectCommand.Parameters.Add(""@" & CleanName(foreignKey.KeyColumn.Name, Languages.VBNet) & """, Me." & foreignKey.KeyColumn.PropertyName & ")"
                                 ' The procedure name built here must equal one of the two
                                 ' names GenerateGetSP gives the link table's procedures: "Get"
                                 ' & class name of one side & collection name of the other.
@@ -806,7 +806,7 @@ Public Class Table
                                 Next
 
                                 For Each keyColumn In foreignKey.ForeignTable.Columns
-                                    If keyColumn.IsPrimaryKey And Not IsNothing(primaryKeyColumn.ParentTable) AndAlso keyColumn.ParentTable.Name = Me.Name Then
+                                    If keyColumn.IsPrimaryKey And Not IsNothing(keyColumn.ParentTable) AndAlso keyColumn.ParentTable.Name = Me.Name Then
                                         ownTable = keyColumn.ParentTable
                                         Exit For
                                     End If
@@ -1000,7 +1000,7 @@ Public Class Table
                 ' Names are lowercased in their first character unless the first two
                 ' characters are both upper case. For example, Customer becomes [customer],
                 ' while URLItem stays [URLItem].
-                If Column.ParentTable.ClassName.Length < 2 OrElse (Char.IsUpper(Column.ParentTable.ClassName.Chars(0)) = False And Char.IsUpper(Column.ParentTable.ClassName.Chars(1)) = False) OrElse (Char.IsUpper(Column.ParentTable.ClassName.Chars(0)) = False And Char.IsUpper(Column.ParentTable.ClassName.Chars(1)) = True) Then
+                If Column.ParentTable.ClassName.Length < 2 OrElse (Char.IsUpper(Column.ParentTable.ClassName.Chars(0)) = False And Char.IsUpper(Column.ParentTable.ClassName.Chars(1)) = False) OrElse (Char.IsUpper(Column.ParentTable.ClassName.Chars(0)) = True And Char.IsUpper(Column.ParentTable.ClassName.Chars(1)) = False) Then
                     ParameterText = ParameterText & "[" & Column.ParentTable.ClassName.Substring(0, 1).ToLower & Column.ParentTable.ClassName.Substring(1) & "] As [" & Column.ParentTable.ClassName & "]"
                 Else
                     ParameterText = ParameterText & "[" & Column.ParentTable.ClassName & "] As [" & Column.ParentTable.ClassName & "]"
@@ -1383,7 +1383,7 @@ Public Class Table
 
                         If column.DataType.ToLower = "varchar" Or column.DataType.ToLower = "nvarchar" Or column.DataType.ToLower = "char" Or column.DataType.ToLower = "nchar" Then
                             PrimaryKey = PrimaryKey & "(" & column.Size & ")"
-                        ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" And column.DataType.ToLower = "numeric" Then
+                        ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" Or column.DataType.ToLower = "numeric" Then
                             PrimaryKey = PrimaryKey & "(" & column.Precision & ", " & column.Scale & ")"
                         End If
                     Catch ex As Exception
@@ -1428,7 +1428,7 @@ Public Class Table
                     AllPrimaryKeys = AllPrimaryKeys & vbTab & vbTab & "@" & CleanName(column.Name, Languages.VBNet) & " " & column.DataType
                     If column.DataType.ToLower = "varchar" Or column.DataType.ToLower = "nvarchar" Or column.DataType.ToLower = "char" Or column.DataType.ToLower = "nchar" Then
                         AllPrimaryKeys = AllPrimaryKeys & "(" & column.Size & ")"
-                    ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" And column.DataType.ToLower <> "numeric" Then
+                    ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" Or column.DataType.ToLower = "numeric" Then
                         AllPrimaryKeys = AllPrimaryKeys & "(" & column.Precision & ", " & column.Scale & ")"
                     End If
 
@@ -1443,7 +1443,7 @@ Public Class Table
                     Parameters = Parameters & vbTab & vbTab & "@" & CleanName(column.Name, Languages.VBNet) & " " & column.DataType
                     If column.DataType.ToLower = "varchar" Or column.DataType.ToLower = "nvarchar" Or column.DataType.ToLower = "char" Or column.DataType.ToLower = "nchar" Then
                         Parameters = Parameters & "(" & column.Size & ")"
-                    ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" And column.DataType.ToLower <> "numeric" Then
+                    ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" Or column.DataType.ToLower = "numeric" Then
                         Parameters = Parameters & "(" & column.Precision & ", " & column.Scale & ")"
                     End If
 
@@ -1470,6 +1470,7 @@ Public Class Table
                 Append(template & vbCrLf & vbCrLf, SingleFileName, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "\" & SingleFileName)
             End If
 
+            If Me.ConnectionString <> "" Then ExecuteSql(template, Me.ConnectionString)
 
             For Each column As Column In PrimaryTable.Columns
                 If (PrimarySelectColumns.Length > 0) Then PrimarySelectColumns = PrimarySelectColumns & ", "
@@ -1487,6 +1488,8 @@ Public Class Table
             Else
                 Append(template & vbCrLf & vbCrLf, SingleFileName, Me.Database.Project.VSDatabaseProject, Me.Database.Project.VSDatabaseProject.SourceControl.Project & "\" & SingleFileName)
             End If
+
+            If Me.ConnectionString <> "" Then ExecuteSql(template, Me.ConnectionString)
         End If
     End Sub
 
@@ -1509,7 +1512,7 @@ Public Class Table
                 AllPrimaryKeys = AllPrimaryKeys & vbTab & vbTab & "@" & CleanName(column.Name, Languages.VBNet) & " " & column.DataType
                 If column.DataType.ToLower = "varchar" Or column.DataType.ToLower = "nvarchar" Or column.DataType.ToLower = "char" Or column.DataType.ToLower = "nchar" Then
                     AllPrimaryKeys = AllPrimaryKeys & "(" & column.Size & ")"
-                ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" And column.DataType.ToLower <> "numeric" Then
+                ElseIf column.DataType.ToLower = "decimal" Or column.DataType.ToLower = "dec" Or column.DataType.ToLower = "numeric" Then
                     AllPrimaryKeys = AllPrimaryKeys & "(" & column.Precision & ", " & column.Scale & ")"
                 End If
                 ' Only link tables make their key parameters optional and wrap each match as
@@ -1675,7 +1678,7 @@ Public Class Table
                 Try
                     returnDataTable.Columns.Add(columnName, fieldType)
                     If Columns.Item(columnName).IsPrimaryKey = True Then
-                        ReDim Preserve myPK(pkCounter + 1)
+                        ReDim Preserve myPK(pkCounter)
                         myPK(pkCounter) = returnDataTable.Columns.Item(columnName)
                         pkCounter = pkCounter + 1
                     End If
