@@ -33,7 +33,8 @@ Public Class CodeManagement
             End If
 
         End If
-        Return oReader.ReadToEnd()
+        GetTemplate = oReader.ReadToEnd()
+        oReader.Close()
 
     End Function
     Public Shared Function GetResource(ByVal filename As String) As String
@@ -171,7 +172,8 @@ Public Class CodeManagement
                 stream = File.Create(destination)
             Else
                 ' A failed open leads to a source control checkout using srcsafe.ini under the
-                ' project's source folder; project is only needed on this path.
+                ' project's source folder, then the file is opened again; project is only needed on
+                ' this path.
                 Try
                     stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 Catch ex As Exception
@@ -182,6 +184,7 @@ Public Class CodeManagement
                     Else
                         Throw New Exception("Unable to checkout file: " & destination)
                     End If
+                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
                 Dim reader As New StreamReader(stream)
                 content = reader.ReadToEnd
@@ -226,6 +229,7 @@ Public Class CodeManagement
                     Else
                         Throw New Exception("Unable to checkout file: " & destination)
                     End If
+                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
                 Dim reader As New StreamReader(stream)
                 existing = reader.ReadToEnd
@@ -233,6 +237,7 @@ Public Class CodeManagement
             'Do Replace
             text = expression.Replace(existing, text)
             'Do Save
+            stream.SetLength(0)
             writer = New StreamWriter(stream)
             writer.Write(text)
             writer.Flush()
@@ -305,17 +310,16 @@ Public Class CodeManagement
                     stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 Finally
                     ' This runs whether the first open worked or a checkout was needed. The whole
-                    ' file is read, then deleted and reopened empty, so the write replaces the
-                    ' content instead of landing after it.
+                    ' file is read here; it is emptied only just before the write, so a file missing
+                    ' a marker is left as it was.
                     Dim reader As New StreamReader(stream)
                     existing = reader.ReadToEnd
-                    reader.Close()
-                    File.Delete(destination)
-                    stream.Close()
-                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
             End If
             'Do Replace
+            ' A new or empty file takes the whole text.
+            If existing = "" Then existing = text
+            If existing.IndexOf(endText) < 0 Then Throw New Exception("Missing " & endText & " in " & destination)
             Dim startPos As String = existing.Substring(0, existing.IndexOf(startText))
             Dim endPos As String = existing.Substring(existing.IndexOf(endText) + endText.Length)
             ' The markers themselves come from text, from the start of startText to the end of
@@ -323,6 +327,7 @@ Public Class CodeManagement
             text = text.Substring(text.IndexOf(startText), text.IndexOf(endText) - text.IndexOf(startText) + endText.Length)
             text = startPos & text & endPos
             'Do Save
+            stream.SetLength(0)
             writer = New StreamWriter(stream)
             writer.Write(text)
             writer.Flush()
@@ -334,6 +339,8 @@ Public Class CodeManagement
                 writer = Nothing
                 stream.Close()
                 stream = Nothing
+            ElseIf Not IsNothing(stream) Then
+                stream.Close()
             End If
         End Try
     End Function
@@ -350,6 +357,10 @@ Public Class CodeManagement
             If Not File.Exists(destination) Then File.Create(destination).Close()
             Dim srcreader As StreamReader = New StreamReader(destination)
             Dim existing As String = srcreader.ReadToEnd
+            ' The reader is closed at once, so an edit below that fails does not leave the file
+            ' open, and the delete further down can go ahead.
+            srcreader.Close()
+            srcreader = Nothing
 
             Dim oStartPos As Integer
             Dim oEndPos As Integer
@@ -368,9 +379,6 @@ Public Class CodeManagement
             Else
                 existing = existing.Insert(existing.Length, text)
             End If
-            ' The reader must be closed before the delete, since it still holds the file open.
-            srcreader.Close()
-            srcreader = Nothing
             File.Delete(destination)
             oFile = Nothing
             ' The file was deleted first because OpenWrite does not truncate; writing into the old

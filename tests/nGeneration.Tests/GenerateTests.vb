@@ -236,6 +236,11 @@ Public Class GenerateTests
         Assert.EndsWith("' kept", File.ReadAllText(Output("Business/Customer.vb")))
         Dim business As Reflection.Assembly = Load(Output("Business/bin/Shop.Business.dll"), Load(Output("Data/bin/Shop.Data.dll")))
         Assert.NotNull(business.GetType("Business.Customers", True).GetMethod("Newest"))
+
+        File.WriteAllText(customers, "' written by hand")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.Equal("' written by hand", File.ReadAllText(customers))
         Close(main)
     End Sub
 
