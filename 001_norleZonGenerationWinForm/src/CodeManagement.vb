@@ -423,7 +423,7 @@ Public Class CodeManagement
     Public Shared Function CleanName(ByVal name As String, Optional ByVal language As Languages = Languages.VBNet) As String
         Try
             If Not IsNothing(name) AndAlso name.Length > 0 Then
-                name = Regex.Replace(name, ":Ps|:Pe|:Pi|:Pf|:Po|:Sm|:Sc|:Sk|:So|:Zs|:Wh|-|\(|\)", "")
+                name = Regex.Replace(name, "\p{Ps}|\p{Pe}|\p{Pi}|\p{Pf}|\p{Po}|\p{Sm}|\p{Sc}|\p{Sk}|\p{So}|\p{Zs}|\s|-|\(|\)", "")
                 'Strip off left and right brackets if column was entered this way 
                 If name.Substring(0, 1) = "[" Then
                     name = name.Substring(1)
@@ -638,11 +638,11 @@ Public Class CodeManagement
                     	Directory.CreateDirectory(project.BusinessOutput & "\bin\")
                     End If
 
-                    ' The data library is copied into the business bin folder because the Business
-                    ' case references it from there. Data must therefore be compiled before
-                    ' Business.
-                    File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", True)
-					If parameters.IncludeDebugInformation Then
+                    ' The data library, when it compiled, is copied into the business bin folder
+                    ' because the Business case references it from there. Data must therefore be
+                    ' compiled before Business.
+                    If Not results.Errors.HasErrors Then File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", True)
+					If parameters.IncludeDebugInformation And Not results.Errors.HasErrors Then
 						File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".pdb", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".pdb", True)
 					End If
 
@@ -694,14 +694,14 @@ Public Class CodeManagement
         Try
             If type = "Function" Then
                 If compare.IndexOf("FUNCTION " & name.ToUpper) < 0 Then
-                    code.Insert(code.IndexOf("End Function") - 1, vbCrLf & text & vbCrLf)
+                    code = code.Insert(code.IndexOf("End Function") + 12, vbCrLf & text & vbCrLf)
                     Save(code, filename, True)
                     Return True
                 End If
             ElseIf type = "Sub" Then
                 ' The new Sub goes after the first "End Sub" in the file.
                 If compare.IndexOf("SUB " & name.ToUpper) < 0 Then
-                    code = code.Insert(code.IndexOf("End Sub") + 8, vbCrLf & text & vbCrLf)
+                    code = code.Insert(code.IndexOf("End Sub") + 7, vbCrLf & text & vbCrLf)
                     ' Save with blowAway True deletes and recreates the file with the edited code.
                     Save(code, filename, True)
                     Return True
@@ -749,15 +749,15 @@ Public Class CodeManagement
                     Return True
                 End If
             ElseIf type = "PropertyComment" Then
-                If compare.IndexOf("PROPERTY " & name.ToUpper) < 0 Then
+                If compare.IndexOf("PROPERTY " & name.ToUpper) >= 0 Then
                     Dim prePos As Integer = compare.IndexOf("PROPERTY " & name.ToUpper)
                     Dim postPos As Integer = compare.IndexOf("END PROPERTY", prePos)
                     Dim oContent As String = code.Substring(prePos, postPos - prePos)
-                    oContent.Insert(0, vbCrLf)
-                    oContent.Replace(vbCrLf, vbCrLf & "'")
-                    oContent.Remove(0, 1)
+                    oContent = oContent.Insert(0, vbCrLf)
+                    oContent = oContent.Replace(vbCrLf, vbCrLf & "'")
+                    oContent = oContent.Remove(0, 2)
                     code = code.Remove(prePos, postPos - prePos)
-                    code.Insert(prePos, oContent)
+                    code = code.Insert(prePos, oContent)
                     Save(code, filename, True)
                     Return True
                 End If

@@ -245,6 +245,20 @@ Public Class GenerateTests
     End Sub
 
     ''' <summary>
+    ''' A data namespace that is no identifier: the data layer's compiler errors are in the error log.
+    ''' </summary>
+    <Fact()> _
+    Public Sub ADataLayerThatDoesNotCompileHasItsErrorsLogged()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        main.frmProjectView.CurrentProject.DataNamespace = "Data Layer"
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Dim errors = main.lvwErrors.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)
+        Assert.Contains("End of statement expected.", errors)
+        Close(main)
+    End Sub
+
+    ''' <summary>
     ''' A data class and a script, each read-only and checked in; the Database Path is in the form that Project
     ''' Properties fills in from the database project, "\Create Scripts" after its folder.
     ''' </summary>
