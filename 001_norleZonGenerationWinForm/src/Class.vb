@@ -34,11 +34,9 @@ Class TableComparer
         Dim table1 As Table = x
         Dim table2 As Table = y
 
-        ' Only the first character's code is compared, so names sharing a first letter count as
-        ' equal and their relative order after sorting is not fixed.
-        If Asc(table1.Name) < Asc(table2.Name) Then
+        If table1.Name < table2.Name Then
             Return -1
-        ElseIf Asc(table1.Name) = Asc(table2.Name) Then
+        ElseIf table1.Name = table2.Name Then
             Return 0
         Else
             Return 1
@@ -62,8 +60,7 @@ Public Class BusinesLogicProject
             Try
                 XmlProjectDocument.Load(ProjectSrc)
             Catch ex2 As Exception
-                ' The message logged is from the first load failure, not the retry.
-                ErrorLog.Messages.Add(ex.Message)
+                ErrorLog.Messages.Add(ex2.Message)
             End Try
         End Try
     End Sub
@@ -74,7 +71,7 @@ Public Class BusinesLogicProject
                 XmlProjectDocument.Save(ProjectSrc)
             End If
         Catch ex As Exception
-
+            ErrorLog.Messages.Add(ex.Message)
         End Try
 
     End Sub
@@ -110,7 +107,7 @@ Public Class DataAccessProject
                 XmlProjectDocument.Save(ProjectSrc)
             End If
         Catch ex As Exception
-
+            ErrorLog.Messages.Add(ex.Message)
         End Try
 
     End Sub
@@ -216,6 +213,7 @@ Public Class DatabaseProject
 
                 ' The script goes in as the folder's first line, after its header.
                 Content = Content.Insert(String.Join(vbCrLf, Lines, 0, FolderLine).Length + 2, begin)
+                Lines = Regex.Split(Content, vbCrLf)
 
                 IsChanged = True
             End If

@@ -259,6 +259,31 @@ Public Class GenerateTests
     End Sub
 
     ''' <summary>
+    ''' The data and business project files held open by another program: each failed save is in the error log.
+    ''' </summary>
+    <Fact()> _
+    Public Sub AProjectFileThatCannotBeSavedIsInTheErrorLog()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        Dim held As New List(Of FileStream)
+        For Each layer As String In {"Data", "Business"}
+            Directory.CreateDirectory(Output(layer))
+            File.WriteAllText(Output(layer & "/" & layer & ".vbproj"), _
+                "<VisualStudioProject><VisualBasic><Files><Include><File RelPath=""AssemblyInfo.vb"" /></Include></Files></VisualBasic></VisualStudioProject>")
+            held.Add(File.Open(Output(layer & "/" & layer & ".vbproj"), FileMode.Open, FileAccess.Read, FileShare.Read))
+        Next
+        Try
+            UI.ClickMenu(main, "&Project", "&Generate Code")
+            Generated(main)
+        Finally
+            held.ForEach(Sub(s) s.Close())
+        End Try
+        Dim errors = main.lvwErrors.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)
+        Assert.Contains(errors, Function(e) e.Contains(Output("Data/Data.vbproj")))
+        Assert.Contains(errors, Function(e) e.Contains(Output("Business/Business.vbproj")))
+        Close(main)
+    End Sub
+
+    ''' <summary>
     ''' A data class and a script, each read-only and checked in; the Database Path is in the form that Project
     ''' Properties fills in from the database project, "\Create Scripts" after its folder.
     ''' </summary>
