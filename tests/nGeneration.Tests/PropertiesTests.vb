@@ -145,19 +145,19 @@ Public Class PropertiesTests
         tables("Customers").ClassName = "Client"
 
         UI.ClickMenu(main, "Format", "Namin&g", "C++ Format")
-        Assert.Equal("client orderProduct order product productList", Names(tables, Function(t) t.ClassName))
-        Assert.Equal("customers  orders products productLists", Names(tables, Function(t) t.CollectionName))
+        Assert.Equal("client orderProduct order productList product", Names(tables, Function(t) t.ClassName))
+        Assert.Equal("customers  orders productLists products", Names(tables, Function(t) t.CollectionName))
         Assert.Equal("orderID customer orderDate shipped", Names(tables, Function(t) If(t.Name = "Orders", Names(t.Columns), "")).Trim())
         Assert.Equal("client", Node(main, "Customers").Text)
         Assert.True(main.frmProjectView.CurrentProject.IsChanged)
 
         UI.ClickMenu(main, "Format", "Namin&g", "Microsoft Format")
-        Assert.Equal("Client OrderProduct Order Product ProductList", Names(tables, Function(t) t.ClassName))
+        Assert.Equal("Client OrderProduct Order ProductList Product", Names(tables, Function(t) t.ClassName))
         Assert.Equal("OrderID Customer OrderDate Shipped", Names(tables("Orders").Columns))
 
         UI.ClickMenu(main, "Format", "Namin&g", "Original Format")
-        Assert.Equal("Customer OrderProduct Order Product ProductList", Names(tables, Function(t) t.ClassName))
-        Assert.Equal("Customers  Orders Products ProductLists", Names(tables, Function(t) t.CollectionName))
+        Assert.Equal("Customer OrderProduct Order ProductList Product", Names(tables, Function(t) t.ClassName))
+        Assert.Equal("Customers  Orders ProductLists Products", Names(tables, Function(t) t.CollectionName))
         Assert.Equal("OrderID Customer OrderDate Shipped", Names(tables("Orders").Columns))
         Assert.Equal("Customer", Node(main, "Customers").Text)
         UI.Answer("No")
