@@ -33,7 +33,8 @@ Public Class CodeManagement
             End If
 
         End If
-        Return oReader.ReadToEnd()
+        GetTemplate = oReader.ReadToEnd()
+        oReader.Close()
 
     End Function
     Public Shared Function GetResource(ByVal filename As String) As String
@@ -171,7 +172,8 @@ Public Class CodeManagement
                 stream = File.Create(destination)
             Else
                 ' A failed open leads to a source control checkout using srcsafe.ini under the
-                ' project's source folder; project is only needed on this path.
+                ' project's source folder, then the file is opened again; project is only needed on
+                ' this path.
                 Try
                     stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 Catch ex As Exception
@@ -182,6 +184,7 @@ Public Class CodeManagement
                     Else
                         Throw New Exception("Unable to checkout file: " & destination)
                     End If
+                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
                 Dim reader As New StreamReader(stream)
                 content = reader.ReadToEnd
@@ -226,6 +229,7 @@ Public Class CodeManagement
                     Else
                         Throw New Exception("Unable to checkout file: " & destination)
                     End If
+                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
                 Dim reader As New StreamReader(stream)
                 existing = reader.ReadToEnd
@@ -233,6 +237,7 @@ Public Class CodeManagement
             'Do Replace
             text = expression.Replace(existing, text)
             'Do Save
+            stream.SetLength(0)
             writer = New StreamWriter(stream)
             writer.Write(text)
             writer.Flush()
@@ -305,17 +310,16 @@ Public Class CodeManagement
                     stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 Finally
                     ' This runs whether the first open worked or a checkout was needed. The whole
-                    ' file is read, then deleted and reopened empty, so the write replaces the
-                    ' content instead of landing after it.
+                    ' file is read here; it is emptied only just before the write, so a file missing
+                    ' a marker is left as it was.
                     Dim reader As New StreamReader(stream)
                     existing = reader.ReadToEnd
-                    reader.Close()
-                    File.Delete(destination)
-                    stream.Close()
-                    stream = File.Open(destination, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 End Try
             End If
             'Do Replace
+            ' A new or empty file takes the whole text.
+            If existing = "" Then existing = text
+            If existing.IndexOf(endText) < 0 Then Throw New Exception("Missing " & endText & " in " & destination)
             Dim startPos As String = existing.Substring(0, existing.IndexOf(startText))
             Dim endPos As String = existing.Substring(existing.IndexOf(endText) + endText.Length)
             ' The markers themselves come from text, from the start of startText to the end of
@@ -323,6 +327,7 @@ Public Class CodeManagement
             text = text.Substring(text.IndexOf(startText), text.IndexOf(endText) - text.IndexOf(startText) + endText.Length)
             text = startPos & text & endPos
             'Do Save
+            stream.SetLength(0)
             writer = New StreamWriter(stream)
             writer.Write(text)
             writer.Flush()
@@ -334,6 +339,8 @@ Public Class CodeManagement
                 writer = Nothing
                 stream.Close()
                 stream = Nothing
+            ElseIf Not IsNothing(stream) Then
+                stream.Close()
             End If
         End Try
     End Function
@@ -350,6 +357,10 @@ Public Class CodeManagement
             If Not File.Exists(destination) Then File.Create(destination).Close()
             Dim srcreader As StreamReader = New StreamReader(destination)
             Dim existing As String = srcreader.ReadToEnd
+            ' The reader is closed at once, so an edit below that fails does not leave the file
+            ' open, and the delete further down can go ahead.
+            srcreader.Close()
+            srcreader = Nothing
 
             Dim oStartPos As Integer
             Dim oEndPos As Integer
@@ -368,9 +379,6 @@ Public Class CodeManagement
             Else
                 existing = existing.Insert(existing.Length, text)
             End If
-            ' The reader must be closed before the delete, since it still holds the file open.
-            srcreader.Close()
-            srcreader = Nothing
             File.Delete(destination)
             oFile = Nothing
             ' The file was deleted first because OpenWrite does not truncate; writing into the old
@@ -415,7 +423,7 @@ Public Class CodeManagement
     Public Shared Function CleanName(ByVal name As String, Optional ByVal language As Languages = Languages.VBNet) As String
         Try
             If Not IsNothing(name) AndAlso name.Length > 0 Then
-                name = Regex.Replace(name, ":Ps|:Pe|:Pi|:Pf|:Po|:Sm|:Sc|:Sk|:So|:Zs|:Wh|-|\(|\)", "")
+                name = Regex.Replace(name, "\p{Ps}|\p{Pe}|\p{Pi}|\p{Pf}|\p{Po}|\p{Sm}|\p{Sc}|\p{Sk}|\p{So}|\p{Zs}|\s|-|\(|\)", "")
                 'Strip off left and right brackets if column was entered this way 
                 If name.Substring(0, 1) = "[" Then
                     name = name.Substring(1)
@@ -630,11 +638,11 @@ Public Class CodeManagement
                     	Directory.CreateDirectory(project.BusinessOutput & "\bin\")
                     End If
 
-                    ' The data library is copied into the business bin folder because the Business
-                    ' case references it from there. Data must therefore be compiled before
-                    ' Business.
-                    File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", True)
-					If parameters.IncludeDebugInformation Then
+                    ' The data library, when it compiled, is copied into the business bin folder
+                    ' because the Business case references it from there. Data must therefore be
+                    ' compiled before Business.
+                    If Not results.Errors.HasErrors Then File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".dll", True)
+					If parameters.IncludeDebugInformation And Not results.Errors.HasErrors Then
 						File.Copy(project.ClassOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".pdb", project.BusinessOutput & "\bin\" & IIf(project.RootNamespace <> "", project.RootNamespace & ".", "") & project.DataNamespace & ".pdb", True)
 					End If
 
@@ -686,14 +694,14 @@ Public Class CodeManagement
         Try
             If type = "Function" Then
                 If compare.IndexOf("FUNCTION " & name.ToUpper) < 0 Then
-                    code.Insert(code.IndexOf("End Function") - 1, vbCrLf & text & vbCrLf)
+                    code = code.Insert(code.IndexOf("End Function") + 12, vbCrLf & text & vbCrLf)
                     Save(code, filename, True)
                     Return True
                 End If
             ElseIf type = "Sub" Then
                 ' The new Sub goes after the first "End Sub" in the file.
                 If compare.IndexOf("SUB " & name.ToUpper) < 0 Then
-                    code = code.Insert(code.IndexOf("End Sub") + 8, vbCrLf & text & vbCrLf)
+                    code = code.Insert(code.IndexOf("End Sub") + 7, vbCrLf & text & vbCrLf)
                     ' Save with blowAway True deletes and recreates the file with the edited code.
                     Save(code, filename, True)
                     Return True
@@ -741,15 +749,15 @@ Public Class CodeManagement
                     Return True
                 End If
             ElseIf type = "PropertyComment" Then
-                If compare.IndexOf("PROPERTY " & name.ToUpper) < 0 Then
+                If compare.IndexOf("PROPERTY " & name.ToUpper) >= 0 Then
                     Dim prePos As Integer = compare.IndexOf("PROPERTY " & name.ToUpper)
                     Dim postPos As Integer = compare.IndexOf("END PROPERTY", prePos)
                     Dim oContent As String = code.Substring(prePos, postPos - prePos)
-                    oContent.Insert(0, vbCrLf)
-                    oContent.Replace(vbCrLf, vbCrLf & "'")
-                    oContent.Remove(0, 1)
+                    oContent = oContent.Insert(0, vbCrLf)
+                    oContent = oContent.Replace(vbCrLf, vbCrLf & "'")
+                    oContent = oContent.Remove(0, 2)
                     code = code.Remove(prePos, postPos - prePos)
-                    code.Insert(prePos, oContent)
+                    code = code.Insert(prePos, oContent)
                     Save(code, filename, True)
                     Return True
                 End If

@@ -279,6 +279,50 @@ Public Class GenerateTests
         Assert.EndsWith("' kept", File.ReadAllText(Output("Business/Customer.vb")))
         Dim business As Reflection.Assembly = Load(Output("Business/bin/Shop.Business.dll"), Load(Output("Data/bin/Shop.Data.dll")))
         Assert.NotNull(business.GetType("Business.Customers", True).GetMethod("Newest"))
+
+        File.WriteAllText(customers, "' written by hand")
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Assert.Equal("' written by hand", File.ReadAllText(customers))
+        Close(main)
+    End Sub
+
+    ''' <summary>
+    ''' A data namespace that is no identifier: the data layer's compiler errors are in the error log.
+    ''' </summary>
+    <Fact()> _
+    Public Sub ADataLayerThatDoesNotCompileHasItsErrorsLogged()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        main.frmProjectView.CurrentProject.DataNamespace = "Data Layer"
+        UI.ClickMenu(main, "&Project", "&Generate Code")
+        Generated(main)
+        Dim errors = main.lvwErrors.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)
+        Assert.Contains("End of statement expected.", errors)
+        Close(main)
+    End Sub
+
+    ''' <summary>
+    ''' The data and business project files held open by another program: each failed save is in the error log.
+    ''' </summary>
+    <Fact()> _
+    Public Sub AProjectFileThatCannotBeSavedIsInTheErrorLog()
+        Dim main As frmMain = Analyzed("One Stored Procedure Per File", "Debug")
+        Dim held As New List(Of FileStream)
+        For Each layer As String In {"Data", "Business"}
+            Directory.CreateDirectory(Output(layer))
+            File.WriteAllText(Output(layer & "/" & layer & ".vbproj"), _
+                "<VisualStudioProject><VisualBasic><Files><Include><File RelPath=""AssemblyInfo.vb"" /></Include></Files></VisualBasic></VisualStudioProject>")
+            held.Add(File.Open(Output(layer & "/" & layer & ".vbproj"), FileMode.Open, FileAccess.Read, FileShare.Read))
+        Next
+        Try
+            UI.ClickMenu(main, "&Project", "&Generate Code")
+            Generated(main)
+        Finally
+            held.ForEach(Sub(s) s.Close())
+        End Try
+        Dim errors = main.lvwErrors.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)
+        Assert.Contains(errors, Function(e) e.Contains(Output("Data/Data.vbproj")))
+        Assert.Contains(errors, Function(e) e.Contains(Output("Business/Business.vbproj")))
         Close(main)
     End Sub
 
