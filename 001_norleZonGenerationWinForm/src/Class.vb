@@ -96,7 +96,7 @@ Public Class DataAccessProject
             Try
                 XmlProjectDocument.Load(ProjectSrc)
             Catch ex2 As Exception
-                ErrorLog.Messages.Add(ex.Message)
+                ErrorLog.Messages.Add(ex2.Message)
             End Try
         End Try
     End Sub

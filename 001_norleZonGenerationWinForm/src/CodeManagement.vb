@@ -710,7 +710,7 @@ Public Class CodeManagement
                 If compare.IndexOf("PROPERTY [" & name.ToUpper & "]") < 0 And compare.IndexOf("PROPERTY " & name.ToUpper) < 0 Then
                     ' New properties go after the last "End Property". A bracketed property name
                     ' already present returns False.
-                    code = code.Insert(code.LastIndexOf("End Property") + 13, vbCrLf & text & vbCrLf)
+                    code = code.Insert(code.LastIndexOf("End Property") + 12, vbCrLf & text & vbCrLf)
                     Save(code, filename, True)
                     Return True
                 ElseIf compare.IndexOf("PROPERTY [" & name.ToUpper) >= 0 Then
