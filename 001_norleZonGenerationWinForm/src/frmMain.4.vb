@@ -557,6 +557,8 @@ Partial Public Class frmMain
     Private Sub mnuDatabaseStop_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDatabaseStop.Activate, mnuProjectStop.Activate
         If Not IsNothing(Me.ProjectThread) Then
             Try
+                ' A paused thread is resumed first, as Abort throws on a suspended thread.
+                If Me.mnuProjectPause.Text = "Continue" Then Me.ProjectThread.Resume()
                 Me.ProjectThread.Abort()
                 Me.ProjectThread = Nothing
                 ' The captions go back to "Pause" so the next run starts in the running state.
