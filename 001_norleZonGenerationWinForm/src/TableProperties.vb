@@ -111,8 +111,9 @@ Public Class TableProperties
 
         txtCollectionName.Text = Table.CollectionName
         txtCollectionName.Tag = Table
-        chkGenerateObjects.Checked = Table.Create
+        ' The Tag is set first, as the Checked change reads it.
         chkGenerateObjects.Tag = Table
+        chkGenerateObjects.Checked = Table.Create
 
         ' Views get no insert, update or delete procedures, so those controls stay disabled.
         If Not Table.IsView Then
@@ -177,12 +178,11 @@ Public Class TableProperties
         End If
 
         chkReadOnly.Checked = Table.IsReadOnly
-        ' This runs after the Create block, so for a table the box ends up enabled whatever
-        ' chkGenerateObjects shows.
+        ' For a table the box follows chkGenerateObjects, as in the Create block above.
         If Table.IsView Then
             chkReadOnly.Enabled = False
         Else
-            chkReadOnly.Enabled = True
+            chkReadOnly.Enabled = chkGenerateObjects.Checked
         End If
 
         ' Select and search apply to tables and views alike, so they are filled here for both.

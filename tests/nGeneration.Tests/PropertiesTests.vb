@@ -54,6 +54,20 @@ Public Class PropertiesTests
     End Sub
 
     <Fact()> _
+    Public Sub TablePageOfAnUncheckedTableShowsItUnchecked()
+        Dim main As frmMain = Db.Analyze()
+        Dim orders As TreeNode = Node(main, "Orders")
+        orders.Checked = False
+        main.tvwDatabase.SelectedNode = orders
+        Dim properties As TableProperties = CType(main.tabPages.ActiveDocument.Controls(0), TableProperties)
+        Assert.False(properties.chkGenerateObjects.Checked)
+        Assert.False(properties.txtClassName.Enabled)
+        Assert.False(CType(orders.Tag, Table).Create)
+        UI.Answer("No")
+        CloseMain(main)
+    End Sub
+
+    <Fact()> _
     Public Sub ColumnPageShowsTheTypeDefaultIdentityAndRowGuidAndRenamesThePropertyInTheTree()
         Dim main As frmMain = Db.Analyze()
         CodeStyle(main)
