@@ -238,9 +238,10 @@ Partial Public Class frmMain
                 e.Cancel = False
             ElseIf e.Node.Tag.GetType Is GetType(String) Then
                 ' A String-tagged group node passes its new state to its children; each child
-                ' check raises BeforeCheck again and takes the Table branch.
+                ' check raises BeforeCheck again and takes the Table branch. A child already in
+                ' the new state is left alone, as setting it again would still raise BeforeCheck.
                 For Each T As TreeNode In e.Node.Nodes
-                    T.Checked = CType(IIf(e.Node.Checked, False, True), Boolean)
+                    If T.Checked = e.Node.Checked Then T.Checked = CType(IIf(e.Node.Checked, False, True), Boolean)
                 Next
             Else
                 CType(e.Node.Tag, Table).Create = CType(IIf(e.Node.Checked, False, True), Boolean)

@@ -20,6 +20,9 @@ Public Class SolutionTests
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
             Sub(f)
                 Dim chooser As frmProjectView = CType(f, frmProjectView)
+                ' A click on the list's empty space leaves nothing selected; typing then only sets the name.
+                chooser.lvwProjects.SelectedItems.Clear()
+                chooser.txtName.Text = "Sh"
                 chooser.mnuListViewNewProject.PerformClick()
                 chooser.txtName.Text = "Shop"
                 AnswerFolder(chooser.fldSolution, Me.Folder)
@@ -75,6 +78,24 @@ Public Class SolutionTests
         Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Valid)") AndAlso Not main.frmSource.Visible))
         Assert.Equal(New String() {"This solution does not appear to be valid."}, said.ToArray())
         Assert.Equal(valid, Xml(ListFile).SelectSingleNode("//Solution[@Name='Valid']/@Src").Value)
+
+        ' Opening the file again finds it in the list.
+        Dim reopened As Boolean
+        UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
+            Sub(f)
+                Dim chooser As frmProjectView = CType(f, frmProjectView)
+                chooser.lvwProjects.Items(1).Selected = True
+                AnswerFile(valid)
+                UI.OnShown(Function(g) TypeOf g Is frmSource, Sub(g)
+                                                                reopened = True
+                                                                g.Close()
+                                                            End Sub)
+                chooser.btnOK.PerformClick()
+                If chooser.Visible Then chooser.Close()
+            End Sub)
+        UI.ClickMenu(main, "&File", "&Open")
+        Assert.True(UI.WaitFor(Function() reopened AndAlso Not main.frmSource.Visible, 10))
+        Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution[@Name='Valid']").Count)
 
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
             Sub(f)
