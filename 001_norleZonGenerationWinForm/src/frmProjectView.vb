@@ -127,7 +127,8 @@ Partial Public Class frmProjectView
                         Try
                             Projects.Add(Project)
                         Catch ex As Exception
-                            Project = CType(lvwProjects.SelectedItems.Item(0).Tag, Project)
+                            ' The solution is listed already: its listed entry is opened.
+                            Project = Projects(Project.ID)
                             Project.Open()
                             CurrentProject = Project
                         End Try
@@ -299,7 +300,7 @@ Partial Public Class frmProjectView
     End Sub
 
     Private Sub txtName_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtName.TextChanged
-        If lvwProjects.SelectedItems(0).Index = 0 Then
+        If lvwProjects.SelectedItems.Count > 0 AndAlso lvwProjects.SelectedItems(0).Index = 0 Then
             ' Until a folder is browsed, SelectedFolder is "C:", so a name of Orders gives
             ' C:\Orders.xml.
             txtSolution.Text = SelectedFolder & "\" & txtName.Text & ".xml"

@@ -79,24 +79,6 @@ Public Class SolutionTests
         Assert.Equal(New String() {"This solution does not appear to be valid."}, said.ToArray())
         Assert.Equal(valid, Xml(ListFile).SelectSingleNode("//Solution[@Name='Valid']/@Src").Value)
 
-        ' Opening the file again finds it in the list.
-        Dim reopened As Boolean
-        UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
-            Sub(f)
-                Dim chooser As frmProjectView = CType(f, frmProjectView)
-                chooser.lvwProjects.Items(1).Selected = True
-                AnswerFile(valid)
-                UI.OnShown(Function(g) TypeOf g Is frmSource, Sub(g)
-                                                                reopened = True
-                                                                g.Close()
-                                                            End Sub)
-                chooser.btnOK.PerformClick()
-                If chooser.Visible Then chooser.Close()
-            End Sub)
-        UI.ClickMenu(main, "&File", "&Open")
-        Assert.True(UI.WaitFor(Function() reopened AndAlso Not main.frmSource.Visible, 10))
-        Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution[@Name='Valid']").Count)
-
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
             Sub(f)
                 Dim chooser As frmProjectView = CType(f, frmProjectView)
@@ -163,6 +145,31 @@ Public Class SolutionTests
         Assert.Equal("Uno", uno.SelectSingleNode("/Solution/Project/@Name").Value)
         Assert.Equal("Kept", uno.SelectSingleNode("//Classes/@Namespace").Value)
         Assert.Equal("Dos", Xml(Path.Combine(Me.Folder, "Two.xml")).SelectSingleNode("/Solution/Project/@Name").Value)
+        CloseMain(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub RenamedSolutionPickedInTheFileDialogOpensAsItsListedEntry()
+        Dim list As New Projects
+        list.Open(ListFile)
+        Dim one As String = Path.Combine(Me.Folder, "One.xml")
+        list.Create("One", Languages.VBNet, one)
+        list.Save()
+        Dim main As New frmMain
+        UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
+            Sub(f)
+                Dim chooser As frmProjectView = CType(f, frmProjectView)
+                LabelEdited(chooser.lvwProjects, 2, "Uno")
+                chooser.lvwProjects.Items(1).Selected = True
+                AnswerFile(one)
+                UI.OnShown(Function(g) TypeOf g Is frmSource, Sub(g) g.Close())
+                chooser.btnOK.PerformClick()
+                If chooser.Visible Then chooser.Close()
+            End Sub)
+        main.Show()
+
+        Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Uno)") AndAlso Not main.frmSource.Visible, 10))
+        Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution").Count)
         CloseMain(main)
     End Sub
 
