@@ -37,7 +37,7 @@ Partial Public Class frmMain
             ' Index 0 is closed too unless it is the start page. With no documents open,
             ' Documents(0) throws and the Catch below swallows it.
             If Not IsNothing(tabPages.Documents(0)) Then
-                If tabPages.Documents(0).Tag <> "Start Page" Then
+                If Not "Start Page".Equals(tabPages.Documents(0).Tag) Then
                     tabPages.RemoveDocument(tabPages.Documents(0))
                 End If
             End If
@@ -266,7 +266,7 @@ Partial Public Class frmMain
         tvwDatabase.Nodes.Clear()
         For int As Integer = tabPages.Documents.Length - 1 To 1 Step -1
             If int > 0 Then
-                tabPages.Documents(int) = Nothing
+                tabPages.RemoveDocument(tabPages.Documents(int))
             End If
         Next
 
@@ -446,6 +446,7 @@ Partial Public Class frmMain
 
         Dim table As Table
         Dim column As Column
+        If IsNothing(Me.frmProjectView.CurrentProject) Then Exit Sub
         For Each table In Me.frmProjectView.CurrentProject.Database.Tables
             Try
                 ' Class and property names get their first letter upper-cased and underscores
