@@ -54,8 +54,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Opens a project from the command line, treating args(0) as the solution path. This overload
-    ''' does not enable timerLoad, unlike the default constructor.
+    ''' Opens a project from the command line, treating args(0) as the solution path. With a path
+    ''' this overload enables timerLoad too, and the chooser it shows opens that solution.
     ''' </summary>
     Public Sub New(ByVal args() As String)
         MyBase.New()
@@ -72,12 +72,15 @@ Partial Public Class frmMain
             ' Replaces the instance created by the field initializer, so the dialog starts fresh.
             frmProjectView = New frmProjectView
             frmProjectView.Visible = False
-            frmProjectView.ShowDialog(Me)
-            ' Selects the second list entry, so the list must hold at least two items or this
-            ' throws ArgumentOutOfRangeException.
-            frmProjectView.lvwProjects.Items(1).Selected = True
-            frmProjectView.txtSolution.Text = args(0)
-            frmProjectView.btnOK.PerformClick()
+            ' A modal chooser here would block before this form shows, so timerLoad shows it and
+            ' the solution is picked once it shows, when its Load has filled the list: the second
+            ' entry, Existing Solution, opens the path in txtSolution.
+            AddHandler frmProjectView.Shown, Sub()
+                                                frmProjectView.lvwProjects.Items(1).Selected = True
+                                                frmProjectView.txtSolution.Text = args(0)
+                                                frmProjectView.btnOK.PerformClick()
+                                            End Sub
+            timerLoad.Enabled = True
         End If
     End Sub
 

@@ -112,7 +112,14 @@ Partial Public Class frmProjectView
             ElseIf (lvwProjects.SelectedItems.Item(0).Index = 1) Then
                 Dim dlgResult As DialogResult
 
-                dlgResult = fileSolution.ShowDialog(Me)
+                ' A path in the box, which is read-only and cleared for this item, comes from the
+                ' command line and is opened without the file dialog.
+                If txtSolution.Text = "" Then
+                    dlgResult = fileSolution.ShowDialog(Me)
+                Else
+                    fileSolution.FileName = txtSolution.Text
+                    dlgResult = DialogResult.OK
+                End If
                 If (dlgResult = DialogResult.OK) Then
                     Project = New Project
                     Project.Src = fileSolution.FileName
@@ -138,6 +145,7 @@ Partial Public Class frmProjectView
                         MsgBox("This solution does not appear to be valid.", MsgBoxStyle.Exclamation, "Invalid Solution")
                         ' Calling the handler again while item 1 is still selected reopens the
                         ' file dialog, so the user can pick another file.
+                        txtSolution.Text = ""
                         btnOK_Click(sender, e)
                         Exit Sub
                     End If

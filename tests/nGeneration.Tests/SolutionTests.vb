@@ -98,6 +98,20 @@ Public Class SolutionTests
     End Sub
 
     <Fact()> _
+    Public Sub SolutionGivenOnTheCommandLineOpens()
+        Dim valid As String = Path.Combine(Me.Folder, "Valid.xml")
+        Dim creator As New Projects
+        creator.Create("Valid", Languages.VBNet, valid)
+        Dim main As New frmMain(New String() {valid})
+        UI.OnShown(Function(f) TypeOf f Is frmSource, Sub(f) f.Close())
+        main.Show()
+
+        Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Valid)") AndAlso Not main.frmSource.Visible, 10))
+        Assert.Equal(valid, Xml(ListFile).SelectSingleNode("//Solution[@Name='Valid']/@Src").Value)
+        CloseMain(main)
+    End Sub
+
+    <Fact()> _
     Public Sub ListedSolutionIsRenamedByEnterOrWithNoSelectionRemovedAndOpened()
         Dim list As New Projects
         list.Open(ListFile)
