@@ -112,7 +112,14 @@ Partial Public Class frmProjectView
             ElseIf (lvwProjects.SelectedItems.Item(0).Index = 1) Then
                 Dim dlgResult As DialogResult
 
-                dlgResult = fileSolution.ShowDialog(Me)
+                ' A path in the box, which is read-only and cleared for this item, comes from the
+                ' command line and is opened without the file dialog.
+                If txtSolution.Text = "" Then
+                    dlgResult = fileSolution.ShowDialog(Me)
+                Else
+                    fileSolution.FileName = txtSolution.Text
+                    dlgResult = DialogResult.OK
+                End If
                 If (dlgResult = DialogResult.OK) Then
                     Project = New Project
                     Project.Src = fileSolution.FileName
@@ -127,7 +134,8 @@ Partial Public Class frmProjectView
                         Try
                             Projects.Add(Project)
                         Catch ex As Exception
-                            Project = CType(lvwProjects.SelectedItems.Item(0).Tag, Project)
+                            ' The solution is listed already: its listed entry is opened.
+                            Project = Projects(Project.ID)
                             Project.Open()
                             CurrentProject = Project
                         End Try
@@ -137,6 +145,7 @@ Partial Public Class frmProjectView
                         MsgBox("This solution does not appear to be valid.", MsgBoxStyle.Exclamation, "Invalid Solution")
                         ' Calling the handler again while item 1 is still selected reopens the
                         ' file dialog, so the user can pick another file.
+                        txtSolution.Text = ""
                         btnOK_Click(sender, e)
                         Exit Sub
                     End If
@@ -299,7 +308,7 @@ Partial Public Class frmProjectView
     End Sub
 
     Private Sub txtName_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtName.TextChanged
-        If lvwProjects.SelectedItems(0).Index = 0 Then
+        If lvwProjects.SelectedItems.Count > 0 AndAlso lvwProjects.SelectedItems(0).Index = 0 Then
             ' Until a folder is browsed, SelectedFolder is "C:", so a name of Orders gives
             ' C:\Orders.xml.
             txtSolution.Text = SelectedFolder & "\" & txtName.Text & ".xml"

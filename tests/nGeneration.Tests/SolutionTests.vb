@@ -20,6 +20,9 @@ Public Class SolutionTests
         UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
             Sub(f)
                 Dim chooser As frmProjectView = CType(f, frmProjectView)
+                ' A click on the list's empty space leaves nothing selected; typing then only sets the name.
+                chooser.lvwProjects.SelectedItems.Clear()
+                chooser.txtName.Text = "Sh"
                 chooser.mnuListViewNewProject.PerformClick()
                 chooser.txtName.Text = "Shop"
                 AnswerFolder(chooser.fldSolution, Me.Folder)
@@ -95,6 +98,20 @@ Public Class SolutionTests
     End Sub
 
     <Fact()> _
+    Public Sub SolutionGivenOnTheCommandLineOpens()
+        Dim valid As String = Path.Combine(Me.Folder, "Valid.xml")
+        Dim creator As New Projects
+        creator.Create("Valid", Languages.VBNet, valid)
+        Dim main As New frmMain(New String() {valid})
+        UI.OnShown(Function(f) TypeOf f Is frmSource, Sub(f) f.Close())
+        main.Show()
+
+        Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Valid)") AndAlso Not main.frmSource.Visible, 10))
+        Assert.Equal(valid, Xml(ListFile).SelectSingleNode("//Solution[@Name='Valid']/@Src").Value)
+        CloseMain(main)
+    End Sub
+
+    <Fact()> _
     Public Sub ListedSolutionIsRenamedByEnterOrWithNoSelectionRemovedAndOpened()
         Dim list As New Projects
         list.Open(ListFile)
@@ -142,6 +159,31 @@ Public Class SolutionTests
         Assert.Equal("Uno", uno.SelectSingleNode("/Solution/Project/@Name").Value)
         Assert.Equal("Kept", uno.SelectSingleNode("//Classes/@Namespace").Value)
         Assert.Equal("Dos", Xml(Path.Combine(Me.Folder, "Two.xml")).SelectSingleNode("/Solution/Project/@Name").Value)
+        CloseMain(main)
+    End Sub
+
+    <Fact()> _
+    Public Sub RenamedSolutionPickedInTheFileDialogOpensAsItsListedEntry()
+        Dim list As New Projects
+        list.Open(ListFile)
+        Dim one As String = Path.Combine(Me.Folder, "One.xml")
+        list.Create("One", Languages.VBNet, one)
+        list.Save()
+        Dim main As New frmMain
+        UI.OnShown(Function(f) TypeOf f Is frmProjectView, _
+            Sub(f)
+                Dim chooser As frmProjectView = CType(f, frmProjectView)
+                LabelEdited(chooser.lvwProjects, 2, "Uno")
+                chooser.lvwProjects.Items(1).Selected = True
+                AnswerFile(one)
+                UI.OnShown(Function(g) TypeOf g Is frmSource, Sub(g) g.Close())
+                chooser.btnOK.PerformClick()
+                If chooser.Visible Then chooser.Close()
+            End Sub)
+        main.Show()
+
+        Assert.True(UI.WaitFor(Function() main.Text.EndsWith("(Uno)") AndAlso Not main.frmSource.Visible, 10))
+        Assert.Equal(1, Xml(ListFile).SelectNodes("//Solution").Count)
         CloseMain(main)
     End Sub
 
