@@ -276,18 +276,22 @@ Public Class Database
         Dim pTemplatePropertyNew As String = ""
         Dim pProperties As String = ""
         Dim pExtension As String = ".vb"
+        Dim pTypeOf As String = "GetType([{0}])"
 
         If Me.Project.ClassLanguage = Languages.VBNet Then
             pTemplateCollection = CodeManagement.GetTemplate("Classes\VB .Net\Business\Collection.vb")
             pTemplateClass = CodeManagement.GetTemplate("Classes\VB .Net\Business\Class.vb")
             pTemplatePropertyNew = CodeManagement.GetTemplate("Classes\VB .Net\Business\Properties\New.vb")
             pTemplateProperty = CodeManagement.GetTemplate("Classes\VB .Net\Business\Properties\NewID.vb")
+            pTemplateActivators = CodeManagement.GetTemplate("Classes\VB .Net\Business\ActivatorTypes.vb")
         Else
             pTemplateCollection = CodeManagement.GetTemplate("Classes\CSharp\Business\Collection.cs")
             pTemplateClass = CodeManagement.GetTemplate("Classes\CSharp\Business\Class.cs")
             pTemplatePropertyNew = CodeManagement.GetTemplate("Classes\CSharp\Business\Properties\New.cs")
             pTemplateProperty = CodeManagement.GetTemplate("Classes\CSharp\Business\Properties\NewID.cs")
+            pTemplateActivators = CodeManagement.GetTemplate("Classes\CSharp\Business\ActivatorTypes.cs")
             pExtension = ".cs"
+            pTypeOf = "typeof({0});"
         End If
 
         Me.Project.VSBusinessLogicProject.Open()
@@ -409,13 +413,8 @@ Public Class Database
 
                 ' Each generated class and collection type is registered with
                 ' DataNamespace.Base.ActivatorTypes, indented by four tabs.
-                If Me.Project.ClassLanguage = Languages.VBNet Then
-                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = GetType([" & pTable.ClassName & "])" & vbNewLine
-                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = GetType([" & pTable.CollectionName & "])" & vbNewLine
-                Else
-                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = typeof(" & pTable.ClassName & ");" & vbNewLine
-                    pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = typeof(" & pTable.CollectionName & ");" & vbNewLine
-                End If
+                pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.ClassName & " = " & String.Format(pTypeOf, pTable.ClassName) & vbNewLine
+                pTypeActivators = pTypeActivators & vbTab & vbTab & vbTab & vbTab & Me.Project.DataNamespace & ".Base.ActivatorTypes." & pTable.CollectionName & " = " & String.Format(pTypeOf, pTable.CollectionName) & vbNewLine
 
                 Me.Project.VSBusinessLogicProject.AddClass(pTable.ClassName & pExtension, "Code", "Compile", "", False, False, "", "")
                 Me.Project.VSBusinessLogicProject.AddClass(pTable.CollectionName & pExtension, "Code", "Compile", "", False, False, "", "")
@@ -438,11 +437,6 @@ Public Class Database
 
         Next
 
-        If Me.Project.ClassLanguage = Languages.VBNet Then
-            pTemplateActivators = CodeManagement.GetTemplate("Classes\VB .Net\Business\ActivatorTypes.vb")
-        Else
-            pTemplateActivators = CodeManagement.GetTemplate("Classes\CSharp\Business\ActivatorTypes.cs")
-        End If
         ' ActivatorTypes is rewritten on every run. It lists only the tables generated in this
         ' run.
         CodeManagement.Save(String.Format(pTemplateActivators, Me.Project.BusinessNamespace & ".Base", pTypeActivators), Me.Project.BusinessOutput & "\Base\ActivatorTypes" & pExtension, Me.Project.VSBusinessLogicProject, Me.Project.VSBusinessLogicProject.SourceControl.Project & "/Base/ActivatorTypes" & pExtension)
