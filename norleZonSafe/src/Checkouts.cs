@@ -36,10 +36,8 @@ namespace norleZo.nSafe {
 		}
 
 		internal void Fill() {
-			Checkout checkout;
 			foreach (VSSCheckout item in _Item.vssItem.Checkouts) {
-				checkout = new Checkout(item);
-				Add(checkout);
+				Add(new Checkout(item));
 			}
 		}
 	}

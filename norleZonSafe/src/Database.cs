@@ -113,9 +113,9 @@ namespace norleZo.nSafe {
 			try {
 
 				source = source.Replace("/", @"\");
-				VSSItem _Item = vssDatabase.get_VSSItem(source, deleted);
+				VSSItem vssItem = vssDatabase.get_VSSItem(source, deleted);
 				Item item = new Item();
-				item.Fill(_Item);
+				item.Fill(vssItem);
 
 				return item;
 

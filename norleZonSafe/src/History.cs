@@ -24,17 +24,17 @@ namespace norleZo.nSafe {
 		}
 
 		internal static History Open() {
-			History History = new History();
+			History history = new History();
 
 			try {
 				using (Stream s = File.OpenRead(path+@"\"+"nSafeHistory.xml")) {
-					XmlSerializer ser = new XmlSerializer(new History().GetType(), new XmlRootAttribute("nSafeHistory"));
-					History = (History)ser.Deserialize(s);
+					XmlSerializer ser = new XmlSerializer(typeof(History), new XmlRootAttribute("nSafeHistory"));
+					history = (History)ser.Deserialize(s);
 					s.Close();
 				}
 			} catch {}
 
-			return History;
+			return history;
 		}
 
 		public int Add(HistoryDatabase item) {

@@ -140,9 +140,8 @@ namespace norleZo.nSafe
 		{
 			get
 			{
-				int type = vssItem.Type;
-				// Only 0 means project; every other value is treated as a file.
-				if(type == 0)
+				// Every type other than a project is treated as a file.
+				if(vssItem.Type == (int)ItemType.Project)
 					return ItemType.Project;
 
 				return ItemType.File;
@@ -335,8 +334,7 @@ namespace norleZo.nSafe
 		/// <param name="comment">Comment associated with the version created by the add.</param>
 		public void Add(string name, string comment)
 		{
-			// 1048576 is the value of Add.Auto, so the file type is detected from its contents.
-			vssItem.Add(name, comment, 1048576 );
+			vssItem.Add(name, comment, (int)Enums.Add.Auto);
 		}
 
 		/// <summary>
@@ -345,7 +343,7 @@ namespace norleZo.nSafe
 		/// <param name="name">Name of the external file to add to Visual SourceSafe. If the file can't be found, the method fails</param>
 		public void Add(string name)
 		{
-			vssItem.Add(name, "", 1048576);
+			vssItem.Add(name, "", (int)Enums.Add.Auto);
 		}
 
 		/// <summary>
