@@ -842,9 +842,9 @@ namespace SqlServer {
 			index.IsConstraint = constraint;
 			if (index.IsClustered && hasClustered) throw new SqlError(1902, "Cannot create more than one clustered index on table '" + table.Name + "'.");
 			index.Id = index.IsClustered ? 1 : Math.Max(2, table.Indexes.Select(i => i.Id + 1).DefaultIfEmpty(2).Max());
-			foreach (string name2 in columns) {
-				Column c = table.Find(name2);
-				if (c == null) throw new SqlError(1911, "Column name '" + name2 + "' does not exist in the target table.");
+			foreach (string columnName in columns) {
+				Column c = table.Find(columnName);
+				if (c == null) throw new SqlError(1911, "Column name '" + columnName + "' does not exist in the target table.");
 				index.Columns.Add(c.Name);
 				if (primaryKey) c.Nullable = false;
 			}

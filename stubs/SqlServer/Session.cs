@@ -52,8 +52,7 @@ namespace SqlServer {
 								Send(PreLogin());
 								break;
 							case 0x10:
-								TokenWriter login = Login(message);
-								Send(login);
+								Send(Login(message));
 								if (state.Database == null) return;
 								break;
 							case 0x01:
@@ -134,7 +133,7 @@ namespace SqlServer {
 			byte[][] options = { new byte[] { 8, 0, 0x07, 0xF7, 0, 0 }, new byte[] { 2 }, new byte[] { 0 }, new byte[0], new byte[] { 0 } };
 			int offset = options.Length * 5 + 1;
 			for (int i = 0; i < options.Length; i++) {
-				w.Byte((byte)i);
+				w.Byte(i);
 				w.UShortBE(offset);
 				w.UShortBE(options[i].Length);
 				offset += options[i].Length;
