@@ -64,7 +64,6 @@ Public Class ProjectProperties
         txtBusinessPath.Text = Project.BusinessOutput
         txtBusinessProject.Text = Project.BusinessProject
         txtBusinessNamespace.Text = Project.BusinessNamespace
-        txtBusinessPath.Text = Project.BusinessOutput
         txtRootNamespace.Text = Project.RootNamespace
         Me.txtSingleStoredProcedureName.Text = Project.Database.Filename
         cboOutputFormat.Text = Project.Database.OutputFormat
@@ -229,7 +228,7 @@ Public Class ProjectProperties
 
     Private Sub txtSQLProject_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSQLProject.Leave
         If Not IsNothing(Project) Then
-            CType(Project, Project).Database.DatabaseProject = txtSQLProject.Text
+            Project.Database.DatabaseProject = txtSQLProject.Text
 
             If Me.txtSQLProject.Text <> "" And Me.txtSQLPath.Text = "" Then
                 Try
@@ -241,7 +240,7 @@ Public Class ProjectProperties
             If Not IsLoading = True Then
                 ' The database script settings keep their own change flag, separate from
                 ' Project.IsChanged.
-                CType(Project, Project).Database.IsChanged = True
+                Project.Database.IsChanged = True
             End If
         End If
     End Sub
@@ -249,7 +248,7 @@ Public Class ProjectProperties
     Private Sub chkDatabaseSingleFile_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDatabaseSingleFile.CheckedChanged
         If Not IsNothing(Project) Then
             Me.txtSingleStoredProcedureName.Visible = Me.chkDatabaseSingleFile.Checked
-            CType(Project, Project).Database.SingleFile = Me.chkDatabaseSingleFile.Checked
+            Project.Database.SingleFile = Me.chkDatabaseSingleFile.Checked
 
             If Me.chkDatabaseSingleFile.Checked Then
                 ' Adds a trailing backslash so a filename can be appended directly, for example
@@ -260,7 +259,7 @@ Public Class ProjectProperties
                 Me.txtSingleStoredProcedureName.Text = ""
             End If
             If Not IsLoading = True Then
-                CType(Project, Project).Database.IsChanged = True
+                Project.Database.IsChanged = True
             End If
         End If
     End Sub

@@ -94,9 +94,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cboHelp_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        If e.KeyChar = Chr(13) Then
-            Dim t As String = cboHelp.ControlText
-            MsgBox(t)
+        If e.KeyChar = vbCr Then
+            MsgBox(cboHelp.ControlText)
         End If
     End Sub
 
@@ -241,10 +240,10 @@ Partial Public Class frmMain
                 ' check raises BeforeCheck again and takes the Table branch. A child already in
                 ' the new state is left alone, as setting it again would still raise BeforeCheck.
                 For Each T As TreeNode In e.Node.Nodes
-                    If T.Checked = e.Node.Checked Then T.Checked = CType(IIf(e.Node.Checked, False, True), Boolean)
+                    If T.Checked = e.Node.Checked Then T.Checked = Not e.Node.Checked
                 Next
             Else
-                CType(e.Node.Tag, Table).Create = CType(IIf(e.Node.Checked, False, True), Boolean)
+                CType(e.Node.Tag, Table).Create = Not e.Node.Checked
                 CType(e.Node.Tag, Table).IsChanged = True
                 ' Opens the gate for the column branch while this table's columns are set, then
                 ' closes it.
@@ -252,12 +251,12 @@ Partial Public Class frmMain
                 For Each T As TreeNode In e.Node.Nodes
                     T.Checked = CType(e.Node.Tag, Table).Create
                 Next
-                Dim T1 As TD.SandDock.DockControl
-                For Each T1 In Me.tabPages.Documents
+                Dim page As TD.SandDock.DockControl
+                For Each page In Me.tabPages.Documents
                     ' An open properties tab belongs to a table when its text equals the table's
                     ' database Name; its first control must be a TableProperties.
-                    If T1.Text = e.Node.Tag.Name Then
-                        CType(T1.Controls(0), TableProperties).chkGenerateObjects.Checked = CType(e.Node.Tag, Table).Create
+                    If page.Text = e.Node.Tag.Name Then
+                        CType(page.Controls(0), TableProperties).chkGenerateObjects.Checked = CType(e.Node.Tag, Table).Create
                     End If
                 Next
                 UnCheckingColumns = False
@@ -287,17 +286,17 @@ Partial Public Class frmMain
         If Me.tvwDatabase.Nodes.Count > 0 Then
             For Each tableRoot As TreeNode In Me.tvwDatabase.Nodes(0).Nodes
                 For Each tableNode As TreeNode In tableRoot.Nodes
-                    Dim text As String = CType(tableNode.Tag, Table).Name
+                    Dim tableText As String = CType(tableNode.Tag, Table).Name
                     If style = "Code Style" Then
-                        text = CType(tableNode.Tag, Table).ClassName
+                        tableText = CType(tableNode.Tag, Table).ClassName
                     End If
-                    tableNode.Text = text
+                    tableNode.Text = tableText
                     For Each columnNode As TreeNode In tableNode.Nodes
-                        Dim text2 As String = CType(columnNode.Tag, Column).Name
+                        Dim columnText As String = CType(columnNode.Tag, Column).Name
                         If style = "Code Style" Then
-                            text2 = CType(columnNode.Tag, Column).PropertyName
+                            columnText = CType(columnNode.Tag, Column).PropertyName
                         End If
-                        columnNode.Text = text2
+                        columnNode.Text = columnText
                     Next
                 Next
             Next

@@ -53,9 +53,9 @@ Partial Public Class frmMain
                 frmProjectView.CurrentProject.Database.Catalog
             ' Shrinking the tree to 1 pixel and restoring the saved width makes the control resize
             ' twice, so it lays itself out again after the rebuild.
-            Dim int As System.Object = tvwDatabase.Width
+            Dim width As Integer = tvwDatabase.Width
             tvwDatabase.Width = 1
-            tvwDatabase.Width = CType(int, Integer)
+            tvwDatabase.Width = width
             Me.ProjectThread = Nothing
 
         End If
@@ -68,9 +68,9 @@ Partial Public Class frmMain
         Dim tableNodes As TreeNode
         Dim columnNodes As TreeNode
         Dim viewNodes As TreeNode
-        Dim viewTreeNode As TreeNode
-        Dim bFoundUnselectedView As Boolean
-        Dim bFoundUnselectedTreeNode As Boolean
+        Dim tableTreeNode As TreeNode
+        Dim bFoundSelectedView As Boolean
+        Dim bFoundSelectedTable As Boolean
         Dim bIsChild As Boolean
         Dim ParentName As String
         Dim ParentIndex As String
@@ -98,30 +98,30 @@ Partial Public Class frmMain
         'Add tables as nodes under database
         Me.tvwDatabase.Nodes.Add(rootNodes)
         tvwDatabase.SelectedNode = rootNodes
-        bFoundUnselectedView = False
-        bFoundUnselectedTreeNode = False
+        bFoundSelectedView = False
+        bFoundSelectedTable = False
 
         For Each table In frmProjectView.CurrentProject.Database.Tables
             bIsChild = False
 
-            viewTreeNode = New TreeNode(table.Name, 1, 1)
-            viewTreeNode.Tag = table
-            viewTreeNode.Checked = table.Create
+            tableTreeNode = New TreeNode(table.Name, 1, 1)
+            tableTreeNode.Tag = table
+            tableTreeNode.Checked = table.Create
 
             'New Tables
             If table.Database.Project.CreatedOn < "1/1/2000" Or table.Database.Project.CreatedOn = Now Then
-                viewTreeNode.Checked = True
+                tableTreeNode.Checked = True
             End If
             If table.IsNew Then
-                viewTreeNode.ForeColor = Color.Blue
+                tableTreeNode.ForeColor = Color.Blue
             End If
             ' Collection tables get no node and no column nodes, but their names are still filled
             ' in below.
             If Not table.IsCollection Then
                 If Not table.IsView Then
-                    tableNodes.Nodes.Add(viewTreeNode)
+                    tableNodes.Nodes.Add(tableTreeNode)
                 Else
-                    viewNodes.Nodes.Add(viewTreeNode)
+                    viewNodes.Nodes.Add(tableTreeNode)
                 End If
             End If
 
@@ -139,14 +139,14 @@ Partial Public Class frmMain
             If table.IsView Then
                 ' Views were created with image 1 and are switched to 3 here, so selecting one
                 ' opens the table page with the view icon.
-                viewTreeNode.ImageIndex = 3
-                viewTreeNode.SelectedImageIndex = 3
+                tableTreeNode.ImageIndex = 3
+                tableTreeNode.SelectedImageIndex = 3
                 If table.Create Then
-                    bFoundUnselectedView = True
+                    bFoundSelectedView = True
                 End If
             Else
                 If table.Create Then
-                    bFoundUnselectedTreeNode = True
+                    bFoundSelectedTable = True
                 End If
             End If
             If Not table.IsCollection Then
@@ -155,7 +155,7 @@ Partial Public Class frmMain
                     columnNodes = New TreeNode(column.Name, 2, 2)
                     columnNodes.Tag = column
                     columnNodes.Checked = table.Create
-                    viewTreeNode.Nodes.Add(columnNodes)
+                    tableTreeNode.Nodes.Add(columnNodes)
 
                 Next
             End If
@@ -166,10 +166,10 @@ Partial Public Class frmMain
             tableNodes.Expand()
             ' A folder stays checked only if at least one of its tables or views has Create set.
             ' The root is checked whenever either folder is.
-            tableNodes.Checked = bFoundUnselectedTreeNode
+            tableNodes.Checked = bFoundSelectedTable
             viewNodes.Expand()
-            viewNodes.Checked = bFoundUnselectedView
-            If bFoundUnselectedView Or bFoundUnselectedTreeNode Then
+            viewNodes.Checked = bFoundSelectedView
+            If bFoundSelectedView Or bFoundSelectedTable Then
                 rootNodes.Checked = True
             End If
 
@@ -572,7 +572,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuTreeGenerate_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTableGenerate.Activate
+    Private Sub mnuTableGenerate_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTableGenerate.Activate
         ' The selected table is stored before taking the same path as Project > Generate. mnuTable
         ' is only shown for nodes whose Tag is a Table.
         TableToGenerate = CType(tvwDatabase.SelectedNode.Tag, Table)

@@ -40,7 +40,7 @@ Partial Public Class frmProjectView
         lvwProjects.Items.Add(lvItem)
         For i As Integer = 0 To Projects.Count - 1
             Try
-                Project = CType(Projects(i), Project)
+                Project = Projects(i)
                 If (File.Exists(Project.Src)) Then
                     lvItem = New ListViewItem(Project.Name)
                     Select Case Project.ClassLanguage
@@ -263,7 +263,7 @@ Partial Public Class frmProjectView
                 lvwProjects.Items(0).Focused = True
             End If
         ElseIf (lvwProjects.SelectedItems.Count > 0) Then
-            Project = CType(Projects(lvwProjects.SelectedItems(0).Index - 2), Project)
+            Project = Projects(lvwProjects.SelectedItems(0).Index - 2)
             txtName.Text = Project.Name
             txtSolution.Text = Project.Src
             txtName.ReadOnly = True
@@ -282,7 +282,7 @@ Partial Public Class frmProjectView
             e.CancelEdit = True
             Exit Sub
         End If
-        Project = CType(Projects(e.Item - 2), Project)
+        Project = Projects(e.Item - 2)
         ' A listed solution not opened yet holds only what Solutions.xml gives; it is read
         ' first, so Save rewrites its file with its settings and tables.
         If Project.ID.Equals(Guid.Empty) Then Project.Open()
