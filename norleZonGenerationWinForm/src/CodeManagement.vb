@@ -50,31 +50,31 @@ Public Class CodeManagement
 
 #Region " Save Template "
     ''' <summary>
-    ''' source is the local path and file is the item path in the source control database. Read-only
+    ''' destination is the local path and filePath is the item path in the source control database. Read-only
     ''' files are checked out before writing. Errors are shown in a message box, not thrown.
     ''' </summary>
-    Public Shared Function Save(ByVal text As String, ByVal source As String, ByVal project As VSProject, ByVal file As String)
+    Public Shared Function Save(ByVal text As String, ByVal destination As String, ByVal project As VSProject, ByVal filePath As String)
         Try
             Dim stream As FileStream
             Dim writer As StreamWriter
-            If IO.File.Exists(source) Then
+            If IO.File.Exists(destination) Then
                 ' FileAttributes.ToString lists combined flags such as "ReadOnly, Archive", so a
                 ' substring search finds read-only among other flags.
-                If IO.File.GetAttributes(source).ToString.IndexOf("ReadOnly") >= 0 Then
+                If IO.File.GetAttributes(destination).ToString.IndexOf("ReadOnly") >= 0 Then
                     Dim database As New nSafe.Database
                     database.Open(project.SourceControl.Source)
-                    database.Item(file).Checkout("nGeneration -> Auto generated changes", source)
+                    database.Item(filePath).Checkout("nGeneration -> Auto generated changes", destination)
                 End If
                 ' OpenWrite keeps the old length. SetLength(0) clears it, so a 60-byte write over
                 ' a 100-byte file does not leave 40 stale bytes.
-                stream = IO.File.OpenWrite(source)
+                stream = IO.File.OpenWrite(destination)
                 Try
                     stream.SetLength(0)
                 Catch ex As Exception
                 End Try
             Else
-                If Not Directory.Exists(Path.GetDirectoryName(source)) Then Directory.CreateDirectory(Path.GetDirectoryName(source))
-                stream = IO.File.Create(source)
+                If Not Directory.Exists(Path.GetDirectoryName(destination)) Then Directory.CreateDirectory(Path.GetDirectoryName(destination))
+                stream = IO.File.Create(destination)
             End If
             writer = New StreamWriter(stream)
             writer.Write(text)
@@ -88,19 +88,19 @@ Public Class CodeManagement
     ''' <summary>
     ''' Same steps as the String overload but without a handler, so exceptions reach the caller.
     ''' </summary>
-    Public Shared Function Save(ByVal text As StringBuilder, ByVal source As String, ByVal project As VSProject, ByVal file As String)
+    Public Shared Function Save(ByVal text As StringBuilder, ByVal destination As String, ByVal project As VSProject, ByVal filePath As String)
         Dim stream As FileStream
-        If IO.File.Exists(source) Then
-            If IO.File.GetAttributes(source).ToString.IndexOf("ReadOnly") >= 0 Then
+        If IO.File.Exists(destination) Then
+            If IO.File.GetAttributes(destination).ToString.IndexOf("ReadOnly") >= 0 Then
                 Dim database As New nSafe.Database
                 database.Open(project.SourceControl.Source)
-                database.Item(file).Checkout("nGeneration -> Auto generated changes", source)
+                database.Item(filePath).Checkout("nGeneration -> Auto generated changes", destination)
             End If
-            stream = IO.File.OpenWrite(source)
+            stream = IO.File.OpenWrite(destination)
             stream.SetLength(0)
         Else
-            If Not Directory.Exists(Path.GetDirectoryName(source)) Then Directory.CreateDirectory(Path.GetDirectoryName(source))
-            stream = IO.File.Create(source)
+            If Not Directory.Exists(Path.GetDirectoryName(destination)) Then Directory.CreateDirectory(Path.GetDirectoryName(destination))
+            stream = IO.File.Create(destination)
         End If
         Dim writer As New StreamWriter(stream)
         writer.Write(text)
@@ -128,7 +128,6 @@ Public Class CodeManagement
                     ErrorLog.Messages.Add(ex.Message)
                 End Try
             End If
-            Dim fileinfo As File = Nothing
             Try
                 If Not Directory.Exists(Path.GetDirectoryName(destination)) Then
                     Directory.CreateDirectory(Path.GetDirectoryName(destination))
@@ -320,12 +319,12 @@ Public Class CodeManagement
             ' A new or empty file takes the whole text.
             If existing = "" Then existing = text
             If existing.IndexOf(endText) < 0 Then Throw New Exception("Missing " & endText & " in " & destination)
-            Dim startPos As String = existing.Substring(0, existing.IndexOf(startText))
-            Dim endPos As String = existing.Substring(existing.IndexOf(endText) + endText.Length)
+            Dim before As String = existing.Substring(0, existing.IndexOf(startText))
+            Dim after As String = existing.Substring(existing.IndexOf(endText) + endText.Length)
             ' The markers themselves come from text, from the start of startText to the end of
             ' endText.
             text = text.Substring(text.IndexOf(startText), text.IndexOf(endText) - text.IndexOf(startText) + endText.Length)
-            text = startPos & text & endPos
+            text = before & text & after
             'Do Save
             stream.SetLength(0)
             writer = New StreamWriter(stream)
@@ -352,7 +351,6 @@ Public Class CodeManagement
     ''' </summary>
     Public Shared Function Insert(ByVal text As String, ByVal destination As String) As Boolean
         Try
-            Dim oFile As File
             Dim oStream As FileStream
             If Not File.Exists(destination) Then File.Create(destination).Close()
             Dim srcreader As StreamReader = New StreamReader(destination)
@@ -380,7 +378,6 @@ Public Class CodeManagement
                 existing = existing.Insert(existing.Length, text)
             End If
             File.Delete(destination)
-            oFile = Nothing
             ' The file was deleted first because OpenWrite does not truncate; writing into the old
             ' file would leave its tail when the new text is shorter.
             oStream = File.OpenWrite(destination)
@@ -405,8 +402,6 @@ Public Class CodeManagement
         If File.Exists(sSaveTo) Then
             File.Delete(sSaveTo)
         End If
-        Dim oFile As File
-        oFile = Nothing
         oStream = File.OpenWrite(sSaveTo)
         Dim writer As StreamWriter = New StreamWriter(oStream)
         writer.Write(String.Format(sTemplate, Params))

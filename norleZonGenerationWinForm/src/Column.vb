@@ -68,10 +68,8 @@ Public Class Column
 
     Public ReadOnly Property ParameterName() As String
         Get
-            ' Inside the getter ParameterName starts as Nothing, so the result is just the
-            ' bracketed camel-cased property name, e.g. OrderDate gives [orderDate].
-            ParameterName = ParameterName & "[" & PropertyName.Substring(0, 1).ToLower & PropertyName.Substring(1) & "]"
-            Return ParameterName
+            ' The bracketed camel-cased property name, e.g. OrderDate gives [orderDate].
+            Return "[" & PropertyName.Substring(0, 1).ToLower & PropertyName.Substring(1) & "]"
         End Get
     End Property
 
@@ -96,7 +94,7 @@ Public Class Column
             ' e.g. Customer_ID gives Customer. This happens only when neither table is a
             ' collection and either the project is unchanged since creation or the column is new.
             ' Only the name made from the column's Name is stripped, so BidID gives Bid once.
-            If IsChild AndAlso _PropertyName = CodeManagement.CleanName(Name, Languages.VBNet) AndAlso Not ParentTable.IsCollection AndAlso Not Table.IsCollection AndAlso ((Table.Database.Project.CreatedOn = Table.Database.Project.UpdatedOn) = True Or IsNew = True) Then
+            If IsChild AndAlso _PropertyName = CodeManagement.CleanName(Name, Languages.VBNet) AndAlso Not ParentTable.IsCollection AndAlso Not Table.IsCollection AndAlso (Table.Database.Project.CreatedOn = Table.Database.Project.UpdatedOn Or IsNew) Then
                 If _PropertyName.ToUpper.EndsWith("_ID") Then
                     _PropertyName = _PropertyName.Substring(0, _PropertyName.Length - 3)
                 ElseIf _PropertyName.ToUpper.EndsWith("ID") Then
@@ -274,7 +272,6 @@ Public Class Column
 
     Public ReadOnly Property BusinessClassInterface() As String
         Get
-            Dim code As String
             Dim ROWO As String
             ' A child whose parent is a collection is exposed read-only and typed as that
             ' collection. A child of a plain class is typed as the parent class, and other columns
@@ -282,19 +279,17 @@ Public Class Column
             If IsChild AndAlso ParentTable.IsCollection Then
                 ROWO = "ReadOnly "
             End If
-            Dim maybeParentTable As String
+            Dim propertyType As String
             If IsChild Then
                 If ParentTable.IsCollection Then
-                    maybeParentTable = ParentTable.CollectionName
+                    propertyType = ParentTable.CollectionName
                 Else
-                    maybeParentTable = ParentTable.ClassName
+                    propertyType = ParentTable.ClassName
                 End If
             Else
-                maybeParentTable = VBType
+                propertyType = VBType
             End If
-            ' code starts as Nothing, which String.Concat treats as empty.
-            code = String.Concat(code, vbTab, vbTab, ROWO, "Property ", PropertyName, " As ", maybeParentTable, vbCrLf)
-            Return code
+            Return String.Concat(vbTab, vbTab, ROWO, "Property ", PropertyName, " As ", propertyType, vbCrLf)
         End Get
     End Property
 
@@ -307,27 +302,27 @@ Public Class Column
                 ' below compares against the exact word.
                 ROWO = "ReadOnly"
             End If
-            Dim maybeParentTable As String
+            Dim propertyType As String
             If IsChild Then
                 If ParentTable.IsCollection Then
-                    maybeParentTable = ParentTable.CollectionName
+                    propertyType = ParentTable.CollectionName
                 Else
-                    maybeParentTable = ParentTable.ClassName
+                    propertyType = ParentTable.ClassName
                 End If
             Else
-                maybeParentTable = VBType
+                propertyType = VBType
             End If
             code = vbTab & vbTab & "Public "
             If ROWO <> "" Then code = code & ROWO & " "
             ' The Implements clause targets I<ClassName>.<PropertyName>, so PropertyName must give
             ' the same value here as when BusinessClassInterface ran.
-            code = code & "Overridable Property " & PropertyName & "() As " & maybeParentTable & " Implements " & Table.Database.Project.BusinessNamespace & ".Interfaces." & "I" & Table.ClassName & "." & PropertyName & vbCrLf
+            code = code & "Overridable Property " & PropertyName & "() As " & propertyType & " Implements " & Table.Database.Project.BusinessNamespace & ".Interfaces." & "I" & Table.ClassName & "." & PropertyName & vbCrLf
             code = code & vbTab & vbTab & vbTab & "Get" & vbCrLf
             code = code & vbTab & vbTab & vbTab & vbTab & "Return(_" & PropertyName & ")" & vbCrLf
             code = code & vbTab & vbTab & vbTab & "End Get" & vbCrLf
             ' Read-only properties get no setter; their backing field is created with New instead.
             If ROWO <> "ReadOnly" Then
-                code = code & vbTab & vbTab & vbTab & "Set(ByVal Value As " & maybeParentTable & ")" & vbCrLf
+                code = code & vbTab & vbTab & vbTab & "Set(ByVal Value As " & propertyType & ")" & vbCrLf
                 code = code & vbTab & vbTab & vbTab & vbTab & "_" & PropertyName & " = Value" & vbCrLf
                 code = code & vbTab & vbTab & vbTab & "End Set" & vbCrLf
             End If
@@ -345,19 +340,19 @@ Public Class Column
                 ' property has no setter.
                 NEW_KEYWORD = True
             End If
-            Dim maybeParentTable As String
+            Dim propertyType As String
             If IsChild Then
                 If ParentTable.IsCollection Then
-                    maybeParentTable = ParentTable.CollectionName
+                    propertyType = ParentTable.CollectionName
                 Else
-                    maybeParentTable = ParentTable.ClassName
+                    propertyType = ParentTable.ClassName
                 End If
             Else
-                maybeParentTable = VBType
+                propertyType = VBType
             End If
             code = vbTab & vbTab & "Private _" & PropertyName & " As "
             If NEW_KEYWORD Then code = code & "New "
-            code = code & maybeParentTable
+            code = code & propertyType
             Return code
         End Get
     End Property

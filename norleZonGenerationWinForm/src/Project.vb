@@ -737,7 +737,7 @@ Public Class Project
         Dim xmlpassword As XmlAttribute = XmlSolution.CreateAttribute("Password")
         Dim xmlOutputFormat As XmlAttribute = XmlSolution.CreateAttribute("OutputFormat")
         Dim xmlfilename As XmlAttribute = XmlSolution.CreateAttribute("Filename")
-        Dim xmlDataProject As XmlAttribute = XmlSolution.CreateAttribute("Project")
+        Dim xmlDatabaseProject As XmlAttribute = XmlSolution.CreateAttribute("Project")
 
         If Not SavePassword Then xmlpassword.Value = ""
 
@@ -752,7 +752,7 @@ Public Class Project
 
         xmlDatabaseType.Value = "SQL Server 2000"
 
-        xmlDataProject.Value = Me.Database.DatabaseProject
+        xmlDatabaseProject.Value = Me.Database.DatabaseProject
 
         If Me.Database.AuthenticationMethod = "Windows" Or Me.Database.AuthenticationMethod = "" Then
             xmlAuthenticationMethod.Value = "Windows"
@@ -781,13 +781,12 @@ Public Class Project
 
         xmldatabase.Attributes.Append(xmlserver)
         xmldatabase.Attributes.Append(xmlcatalog)
-        xmldatabase.Attributes.Append(xmlcatalog)
         xmldatabase.Attributes.Append(xmlAuthenticationMethod)
         xmldatabase.Attributes.Append(xmlusername)
         xmldatabase.Attributes.Append(xmlpassword)
         xmldatabase.Attributes.Append(xmlLanguage)
         xmldatabase.Attributes.Append(xmloutput)
-        xmldatabase.Attributes.Append(xmlDataProject)
+        xmldatabase.Attributes.Append(xmlDatabaseProject)
         xmldatabase.Attributes.Append(xmlDatabaseType)
         xmldatabase.Attributes.Append(xmlOutputFormat)
         xmldatabase.Attributes.Append(xmlfilename)
@@ -798,7 +797,7 @@ Public Class Project
         Dim xmlControls As XmlElement = XmlSolution.CreateElement("Controls")
         Dim xmlBusinessLayer As XmlElement = XmlSolution.CreateElement("Business")
         Dim xmlDataOutput As XmlAttribute = XmlSolution.CreateAttribute("OutputPath")
-        Dim xmlDataProjecta As XmlAttribute = XmlSolution.CreateAttribute("Project")
+        Dim xmlDataProject As XmlAttribute = XmlSolution.CreateAttribute("Project")
         Dim xmlDataNamespace As XmlAttribute = XmlSolution.CreateAttribute("Namespace")
         Dim xmlDataMultipleFiles As XmlAttribute = XmlSolution.CreateAttribute("MultipleFiles")
 
@@ -808,7 +807,7 @@ Public Class Project
         Dim xmlBusinessAssembly As XmlAttribute = XmlSolution.CreateAttribute("Assembly")
 
         xmlDataOutput.Value = ClassOutput
-        xmlDataProjecta.Value = DataProject
+        xmlDataProject.Value = DataProject
         xmlBusinessOutput.Value = BusinessOutput
         xmlBusinessNamespace.Value = BusinessNamespace
         xmlBusinessAssembly.Value = BusinessComponent
@@ -819,7 +818,7 @@ Public Class Project
         xmldata.Attributes.Append(xmlDataOutput)
         xmldata.Attributes.Append(xmlDataNamespace)
         xmldata.Attributes.Append(xmlDataMultipleFiles)
-        xmldata.Attributes.Append(xmlDataProjecta)
+        xmldata.Attributes.Append(xmlDataProject)
 
         xmlBusinessLayer.Attributes.Append(xmlBusinessOutput)
         xmlBusinessLayer.Attributes.Append(xmlBusinessNamespace)
@@ -962,8 +961,8 @@ Public Class Project
 
         ' Each source starts with the shared imports once. Every later piece is separated by two
         ' blank lines.
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & CodeManagement.GetTemplate("Classes\VB .Net\Compiler\Imports.vb"))
-        BusinessProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & CodeManagement.GetTemplate("Classes\VB .Net\Compiler\Imports.vb"))
+        DataProjectSource.Append(vbCrLf & vbCrLf & CodeManagement.GetTemplate("Classes\VB .Net\Compiler\Imports.vb"))
+        BusinessProjectSource.Append(vbCrLf & vbCrLf & CodeManagement.GetTemplate("Classes\VB .Net\Compiler\Imports.vb"))
 
 
         If ClassOutput = "" Or Me.Database.OutputPath = "" Or BusinessOutput = "" Then
@@ -974,7 +973,7 @@ Public Class Project
 
         ErrorLog.Messages.Clear()
 
-        Dim [shared], BaseDataAccessTable As String
+        Dim [shared], ActivatorTypesTemplate As String
 
         ' In single-file mode the old script is deleted so this run writes it anew. A failure is
         ' logged and the run goes on.
@@ -1019,7 +1018,7 @@ Public Class Project
                     ' in-memory compile sees every class. This read is outside any Try, so a
                     ' missing class file stops Generate.
                     Dim sr As New StreamReader(System.IO.File.OpenRead(ClassOutput & "\" & table.ClassName & ".vb"))
-                    DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & sr.ReadToEnd)
+                    DataProjectSource.Append(vbCrLf & vbCrLf & sr.ReadToEnd)
                     sr.Close()
 
 
@@ -1028,15 +1027,15 @@ Public Class Project
                         ' The first absent file here skips the remaining ones for that table.
                         Try
                             sr = New StreamReader(System.IO.File.OpenRead(ClassOutput & "\" & table.CollectionName & ".vb"))
-                            DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & sr.ReadToEnd)
+                            DataProjectSource.Append(vbCrLf & vbCrLf & sr.ReadToEnd)
                             sr.Close()
 
                             sr = New StreamReader(System.IO.File.OpenRead(ClassOutput & "\Enums\" & table.ClassName & ".vb"))
-                            DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & sr.ReadToEnd)
+                            DataProjectSource.Append(vbCrLf & vbCrLf & sr.ReadToEnd)
                             sr.Close()
 
                             sr = New StreamReader(System.IO.File.OpenRead(ClassOutput & "\Queries\" & table.ClassName & ".vb"))
-                            DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & sr.ReadToEnd)
+                            DataProjectSource.Append(vbCrLf & vbCrLf & sr.ReadToEnd)
                             sr.Close()
 
                         Catch Ex As Exception
@@ -1047,7 +1046,7 @@ Public Class Project
             Next
 
         End If
-        Dim table1 As Table = Nothing
+        Dim currentTable As Table = Nothing
 
         If Not System.IO.Directory.Exists(ClassOutput) Then System.IO.Directory.CreateDirectory(ClassOutput)
         If Not System.IO.Directory.Exists(Me.Database.OutputPath) Then System.IO.Directory.CreateDirectory(Me.Database.OutputPath)
@@ -1060,7 +1059,7 @@ Public Class Project
         Else
             AppPath = Application.StartupPath & "\"
         End If
-        If ClassOutput = "" Or ClassOutput = "" Then
+        If ClassOutput = "" Or Me.Database.OutputPath = "" Then
             MsgBox("Missing Class Path or T-SQL Path", MsgBoxStyle.Exclamation, "Missing Information")
             Exit Sub
         End If
@@ -1076,31 +1075,31 @@ Public Class Project
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\DataAccess.vb")
         ' Each base file is saved to disk, appended to DataProjectSource for the compile, and
         ' registered with the data access project.
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & DataAccessSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & DataAccessSource)
         VSDataAccessProject.AddClass("Base\DataAccess.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim ComparisonsSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\Comparisons.vb"), DataNamespace)
         CodeManagement.Save(ComparisonsSource, ClassOutput & "\Base\Comparisons.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\Comparisons.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & ComparisonsSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & ComparisonsSource)
         VSDataAccessProject.AddClass("Base\Comparisons.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim DirectionsSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\Directions.vb"), DataNamespace)
         CodeManagement.Save(DirectionsSource, ClassOutput & "\Base\Directions.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\Directions.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & DirectionsSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & DirectionsSource)
         VSDataAccessProject.AddClass("Base\Directions.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim BaseQuerySource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Queries\Base.vb"), DataNamespace)
         CodeManagement.Save(BaseQuerySource, ClassOutput & "\Base\Query.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\Query.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & BaseQuerySource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & BaseQuerySource)
         VSDataAccessProject.AddClass("Base\Query.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim LogicalOperatorsSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Base\LogicalOperators.vb"), DataNamespace)
         CodeManagement.Save(LogicalOperatorsSource, ClassOutput & "\Base\LogicalOperators.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\LogicalOperators.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & LogicalOperatorsSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & LogicalOperatorsSource)
         VSDataAccessProject.AddClass("Base\LogicalOperators.vb", "Code", "Compile", "", False, False, "", "")
 
 
@@ -1115,19 +1114,19 @@ Public Class Project
         Dim DataProjectInterfaceSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Interfaces\IClass.vb"), DataProjectInterfaceNamespace)
         CodeManagement.Save(DataProjectInterfaceSource, ClassOutput & "\Interfaces\IClass.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Interfaces\IClass.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & DataProjectInterfaceSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & DataProjectInterfaceSource)
         VSDataAccessProject.AddClass("Interfaces\IClass.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim CollectionInterfaceSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Interfaces\ICollection.vb"), DataProjectInterfaceNamespace)
         CodeManagement.Save(CollectionInterfaceSource, ClassOutput & "\Interfaces\ICollection.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Interfaces\ICollection.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & CollectionInterfaceSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & CollectionInterfaceSource)
         VSDataAccessProject.AddClass("Interfaces\ICollection.vb", "Code", "Compile", "", False, False, "", "")
 
         Dim ViewInterfaceSource As String = String.Format(CodeManagement.GetTemplate("Classes\VB .Net\Interfaces\IView.vb"), DataProjectInterfaceNamespace)
         CodeManagement.Save(ViewInterfaceSource, ClassOutput & "\Interfaces\IView.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Interfaces\IView.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & ViewInterfaceSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & ViewInterfaceSource)
         VSDataAccessProject.AddClass("Interfaces\IView.vb", "Code", "Compile", "", False, False, "", "")
 
         Form.ShowStep(Nothing, 0, Form.progressGenerate.Maximum)
@@ -1151,22 +1150,22 @@ Public Class Project
         End If
 
 
-        For Each table1 In tList
-            table1.ClassPath = ClassPath
-            table1.SQLPath = SqlPath
+        For Each currentTable In tList
+            currentTable.ClassPath = ClassPath
+            currentTable.SQLPath = SqlPath
 
-            If table1.Create Then
+            If currentTable.Create Then
                 If SqlPath <> "" Then
-                    table1.GenerateSPs(SqlPath, True)
+                    currentTable.GenerateSPs(SqlPath, True)
                 End If
 
                 ' Class code is produced for every table in a full run, and only for
                 ' TableToGenerate otherwise.
-                If Not table1.IsCollection And ClassPath <> "" And (IsNothing(TableToGenerate) Or (Not IsNothing(TableToGenerate) AndAlso TableToGenerate.Name = table1.Name)) Then
+                If Not currentTable.IsCollection And ClassPath <> "" And (IsNothing(TableToGenerate) Or (Not IsNothing(TableToGenerate) AndAlso TableToGenerate.Name = currentTable.Name)) Then
                     Try
-                        table1.IsGenerated = True
-                        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & table1.GenerateClasses(ClassPath, Me.Database.Tables, "", DataNamespace, True))
-                        VSDataAccessProject.AddClass(table1.ClassName & ".vb", "Code", "Compile", "", False, False, "", "")
+                        currentTable.IsGenerated = True
+                        DataProjectSource.Append(vbCrLf & vbCrLf & currentTable.GenerateClasses(ClassPath, Me.Database.Tables, "", DataNamespace, True))
+                        VSDataAccessProject.AddClass(currentTable.ClassName & ".vb", "Code", "Compile", "", False, False, "", "")
 
                     Catch Ex As Exception
                         ErrorLog.Messages.Add(Ex.Message)
@@ -1174,23 +1173,23 @@ Public Class Project
                 End If
 
                 ' The database project lists the scripts the output format writes.
-                If Not table1.IsCollection And Me.Database.OutputFormat = "One Stored Procedure Per File" Then
-                    For Each sp As StoredProcedure In table1.StoredProcedures
+                If Not currentTable.IsCollection And Me.Database.OutputFormat = "One Stored Procedure Per File" Then
+                    For Each sp As StoredProcedure In currentTable.StoredProcedures
                         If sp.Generate Then
                             ' Views get script files only for their Search and Select procedures.
-                            If Not table1.IsView Or (table1.IsView And (sp.Type = StoredProcedureTypes.Search Or sp.Type = StoredProcedureTypes.Select)) Then
+                            If Not currentTable.IsView Or (currentTable.IsView And (sp.Type = StoredProcedureTypes.Search Or sp.Type = StoredProcedureTypes.Select)) Then
                                 VSDatabaseProject.AddFile(sp.Name & ".sql")
                             End If
                         End If
                     Next
                 ElseIf Me.Database.OutputFormat = "One File Per Table/View" Then
-                    VSDatabaseProject.AddFile(table1.Name & ".sql")
+                    VSDatabaseProject.AddFile(currentTable.Name & ".sql")
                 End If
 
                 Try
-                    Dim dt As DataTable = table1.DataTable
+                    Dim dt As DataTable = currentTable.DataTable
 
-                    For Each column As Column In table1.Columns
+                    For Each column As Column In currentTable.Columns
                         If column.IsIdentity Then
                             dt.Columns.Item(column.Name).AutoIncrement = True
                             ' Identity columns count down from 0 (0, -1, -2, ...). Rows added in
@@ -1207,25 +1206,25 @@ Public Class Project
 
                     ' After this loop no column keeps Unique = True. Uniqueness reaches the
                     ' dataset only through the named constraints below.
-                    For Each column As Column In table1.Columns
+                    For Each column As Column In currentTable.Columns
                         If column.IsUnique Then
                             dt.Columns(column.Name).Unique = False
                         End If
                     Next
 
-                    For Each KeyContraint As Constraint In table1.Constraints
-                        If KeyContraint.IsUnique Then
+                    For Each KeyConstraint As Constraint In currentTable.Constraints
+                        If KeyConstraint.IsUnique Then
 
-                            Dim dcColumn(KeyContraint.Columns.Count - 1) As DataColumn
+                            Dim dcColumn(KeyConstraint.Columns.Count - 1) As DataColumn
                             Dim i As Integer = 0
 
-                            For Each column As Column In KeyContraint.Columns
+                            For Each column As Column In KeyConstraint.Columns
                                 dcColumn(i) = dt.Columns(column.Name)
                                 i += 1
                             Next
 
                             Try
-                                Dim Unique As New UniqueConstraint(KeyContraint.Name, dcColumn)
+                                Dim Unique As New UniqueConstraint(KeyConstraint.Name, dcColumn)
 
                                 ' A name already present is replaced only by a multi-column
                                 ' constraint. Building the constraint fails when a column is
@@ -1249,11 +1248,11 @@ Public Class Project
                     ErrorLog.Messages.Add(Ex.Message)
                 End Try
 
-                If Not table1.IsCollection And IsNothing(Form.TableToGenerate) Then
+                If Not currentTable.IsCollection And IsNothing(Form.TableToGenerate) Then
                     ' Lines for ActivatorTypes. The brackets let class names that are VB keywords
                     ' compile.
-                    [shared] += "" & vbTab & vbTab & "Public Shared [" & table1.ClassName & "] As System.Type = GetType([" & table1.ClassName & "])" & vbCrLf
-                    [shared] += "" & vbTab & vbTab & "Public Shared [" & table1.CollectionName & "] As System.Type = GetType([" & table1.CollectionName & "])" & vbCrLf
+                    [shared] += "" & vbTab & vbTab & "Public Shared [" & currentTable.ClassName & "] As System.Type = GetType([" & currentTable.ClassName & "])" & vbCrLf
+                    [shared] += "" & vbTab & vbTab & "Public Shared [" & currentTable.CollectionName & "] As System.Type = GetType([" & currentTable.CollectionName & "])" & vbCrLf
                 End If
             End If
             Form.ShowStep(Nothing, 1)
@@ -1272,13 +1271,13 @@ Public Class Project
 
         VSDatabaseProject.Close()
 
-        BaseDataAccessTable = CodeManagement.GetTemplate("Classes\VB .Net\Base\ActivatorTypes.vb")
+        ActivatorTypesTemplate = CodeManagement.GetTemplate("Classes\VB .Net\Base\ActivatorTypes.vb")
         ' With quote-free namespaces this matches the /n: argument given to xsd.exe below, so the
         ' typed dataset and the activator types share one namespace.
-        Dim ActivatorTypesSource As String = String.Format(BaseDataAccessTable, DataNamespace & ".Base", [shared])
+        Dim ActivatorTypesSource As String = String.Format(ActivatorTypesTemplate, DataNamespace & ".Base", [shared])
         CodeManagement.Save(ActivatorTypesSource, ClassOutput & "\Base\ActivatorTypes.vb", Database.Project.VSDataAccessProject, _
             Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\ActivatorTypes.vb")
-        DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & ActivatorTypesSource)
+        DataProjectSource.Append(vbCrLf & vbCrLf & ActivatorTypesSource)
         VSDataAccessProject.AddClass("Base\ActivatorTypes.vb", "Code", "Compile", "", False, False, "", "")
 
         BusinessProjectSource.Append(Database.GenerateBusiness(Form.progressGenerate, Form.statusMessage, False))
@@ -1311,11 +1310,11 @@ Public Class Project
             ' name is sdkInstallRootv1.1. An absent key ends this step in the Catch below, which
             ' logs it. If xsd.exe is not found, the typed dataset step is skipped.
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFrameWork")
-            Dim fileVersion As Version
-            fileVersion = Environment.Version
+            Dim runtimeVersion As Version
+            runtimeVersion = Environment.Version
             Dim keyValue As String
             keyValue = "sdkInstallRoot"
-            If (fileVersion.Major = 1 And fileVersion.Minor = 1) Then
+            If (runtimeVersion.Major = 1 And runtimeVersion.Minor = 1) Then
                 keyValue = "sdkInstallRootv1.1"
             End If
 
@@ -1326,8 +1325,8 @@ Public Class Project
                 Dim schemaFile As String = ClassOutput & "\Base\" & GridData.DataSetName & ".xsd"
                 Dim outputPath As String = ClassOutput & "\Base"
                 Dim info As New ProcessStartInfo
-                Dim p As New Process
-                Dim x As String
+                Dim p As Process
+                Dim dataSetSource As String
 
                 info.FileName = xsdExePath
                 ' Example: "C:\Out\Base\Sales.xsd" /d /l:VB /n:"Data.Base" /o:"C:\Out\Base" (Mono's
@@ -1341,7 +1340,6 @@ Public Class Project
                 info.RedirectStandardOutput = True
                 info.UseShellExecute = False
 
-                p = New Process
                 p = Process.Start(info)
                 ' The generated .vb file is read only after xsd.exe has exited.
                 p.WaitForExit()
@@ -1352,19 +1350,19 @@ Public Class Project
 
                     Dim sr As New StreamReader(VBDataSetFilePath)
 
-                    x = sr.ReadToEnd
+                    dataSetSource = sr.ReadToEnd
                     ' Drops everything before the "Namespace" line: the Option and Imports lines
                     ' (Mono's xsd.exe writes no Imports). The combined source already opens
                     ' with the shared imports template, and Options and Imports may not follow
                     ' declarations, so the file's own header has to go.
-                    x = x.Substring(x.IndexOf("Namespace "))
+                    dataSetSource = dataSetSource.Substring(dataSetSource.IndexOf("Namespace "))
 
-                    DataProjectSource.Append(Chr(13) & Chr(10) & Chr(13) & Chr(10) & x)
+                    DataProjectSource.Append(vbCrLf & vbCrLf & dataSetSource)
                     sr.Close()
                     sr = Nothing
 
                     'Make the default designer layout file.
-                    CodeManagement.Save("<?xml version=""1.0"" encoding=""utf-8""?>" & Chr(13) & Chr(10) & "<!--This file is auto-generated by the XML Schema Designer. It holds layout information for components on the designer surface.-->" & Chr(13) & Chr(10) & "<XSDDesignerLayout />", ClassOutput & "\Base\" & Me.Database.Catalog & ".xsx", Database.Project.VSDataAccessProject, _
+                    CodeManagement.Save("<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & "<!--This file is auto-generated by the XML Schema Designer. It holds layout information for components on the designer surface.-->" & vbCrLf & "<XSDDesignerLayout />", ClassOutput & "\Base\" & Me.Database.Catalog & ".xsx", Database.Project.VSDataAccessProject, _
                         Database.Project.VSDataAccessProject.SourceControl.Project & "\Base\" & Me.Database.Catalog & ".xsx")
                     VSDataAccessProject.AddClass("Base\" & GridData.DataSetName & ".xsx", "", "None", GridData.DataSetName & ".xsd", False, False, "", "")
 

@@ -70,7 +70,6 @@ Public Class Table
             Return _ClassName
         End Get
         Set(ByVal Value As String)
-            Dim OldValue As Object = _ClassName
             _ClassName = Value
             ' Spaces become underscores and a leading digit gets an underscore, e.g. "2nd
             ' Order" gives "_2nd_Order". An empty value makes Substring throw; the Catch skips
@@ -317,7 +316,7 @@ Public Class Table
             Dim AdapterForeignKeys As New ForeignKeys
             ' Foreign keys are reduced to one member per related table. A key is skipped when
             ' this table is its foreign table, or when a key with the same name or the same
-            ' foreign table was already taken. The loop at 589 and BusinessObjects apply the
+            ' foreign table was already taken. The property loop below and BusinessObjects apply the
             ' same rule, so the fields declared here and the properties generated later stay
             ' paired.
             For Each ForeignKey As ForeignKey In Me.ForeignKeys
@@ -351,9 +350,7 @@ Public Class Table
                         ' link seen from Order. This table then holds a collection of that far
                         ' table.
                         Dim primaryTable As Table = Nothing
-                        Dim primaryKeyColumn As Column = Nothing
                         For Each column As Column In ForeignKey.ForeignTable.Columns
-                            primaryKeyColumn = column
                             If (column.IsPrimaryKey = True And IsNothing(column.ParentTable) = False) Then
                                 If (column.ParentTable.Name <> Me.Name) Then
                                     primaryTable = column.ParentTable
@@ -535,17 +532,17 @@ Public Class Table
 
                         ' Self-joining link tables get no table-create text.
                         If (RightKey.ParentTable.Name <> Me.Name) Then
-                            Dim RightColumn, LeftColumn As String
+                            Dim LeftKeyType, RightKeyType As String
 
-                            RightColumn = LeftKey.SQLDataType
-                            LeftColumn = RightKey.SQLDataType
+                            LeftKeyType = LeftKey.SQLDataType
+                            RightKeyType = RightKey.SQLDataType
 
                             ' The size is added only when positive. For example, VarChar with
                             ' Size 50 becomes "VarChar, 50".
-                            If (LeftKey.Size > 0) Then RightColumn = RightColumn & ", " & LeftKey.Size
-                            If (RightKey.Size > 0) Then LeftColumn = LeftColumn & ", " & RightKey.Size
+                            If (LeftKey.Size > 0) Then LeftKeyType = LeftKeyType & ", " & LeftKey.Size
+                            If (RightKey.Size > 0) Then RightKeyType = RightKeyType & ", " & RightKey.Size
 
-                            TableCreateText = String.Format(TableCreateText, RightKey.ParentTable.CollectionName, RightKey.Table.StoredProcedures(StoredProcedureTypes.Insert).Name, LeftKey.ParentColumn.PropertyName, RightColumn, RightKey.ParentTable.ClassName, RightKey.ParentColumn.PropertyName, LeftColumn, RightKey.Table.StoredProcedures(StoredProcedureTypes.Delete).Name)
+                            TableCreateText = String.Format(TableCreateText, RightKey.ParentTable.CollectionName, RightKey.Table.StoredProcedures(StoredProcedureTypes.Insert).Name, LeftKey.ParentColumn.PropertyName, LeftKeyType, RightKey.ParentTable.ClassName, RightKey.ParentColumn.PropertyName, RightKeyType, RightKey.Table.StoredProcedures(StoredProcedureTypes.Delete).Name)
                             TableCreateString = TableCreateString & TableCreateText
                             TableCreateText = ""
                         End If
@@ -709,7 +706,7 @@ Public Class Table
 
                     PropertyMapping = ""
                     For Each Column As Column In Me.Columns
-                        ' Unlike the check at 268, a key is skipped here as a self-reference
+                        ' Unlike the adapter-field loop above, a key is skipped here as a self-reference
                         ' only when this table has at least one column whose parent is another
                         ' table.
                         If Me.Name = foreignKey.ForeignTable.Name AndAlso Not IsNothing(Column.ParentTable) AndAlso Me.Name <> Column.ParentTable.Name Then
@@ -1723,7 +1720,7 @@ Public Class Table
 
             For Each foreignKey As ForeignKey In Me.ForeignKeys
                 If foreignKey.ForeignTable.Name <> Me.Name Then
-                    PropertiesText = PropertiesText & foreignKey(Me)
+                    PropertiesText = PropertiesText & foreignKey.BusinessClassInterface(Me)
                 End If
             Next
 
