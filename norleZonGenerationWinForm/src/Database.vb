@@ -297,13 +297,10 @@ Public Class Database
         Me.Project.VSBusinessLogicProject.Open()
 
         Dim pTable As Table
-        Dim pTables As Tables
         Dim pSearchParameters As String
         Dim pParameterList As String
         Dim pTypeActivators As String = ""
         For Each pTable In Tables
-
-            pTables = New Tables
 
             ' Only tables marked for creation that are not collections produce files.
             If pTable.Create = True AndAlso pTable.IsCollection = False Then

@@ -21,7 +21,7 @@ Partial Public Class frmAbout
     Friend WithEvents lblVersion As System.Windows.Forms.Label
     Friend WithEvents lnkCopyright As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkClose As System.Windows.Forms.LinkLabel
-    Friend WithEvents timeClose As System.Windows.Forms.Timer
+    Friend WithEvents timerClose As System.Windows.Forms.Timer
     Friend WithEvents lnkPortions As System.Windows.Forms.LinkLabel
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
@@ -33,7 +33,7 @@ Partial Public Class frmAbout
         Me.lblVersion = New System.Windows.Forms.Label
         Me.lnkCopyright = New System.Windows.Forms.LinkLabel
         Me.lnkClose = New System.Windows.Forms.LinkLabel
-        Me.timeClose = New System.Windows.Forms.Timer(Me.components)
+        Me.timerClose = New System.Windows.Forms.Timer(Me.components)
         Me.lnkPortions = New System.Windows.Forms.LinkLabel
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.Panel1 = New System.Windows.Forms.Panel
@@ -78,9 +78,9 @@ Partial Public Class frmAbout
         Me.lnkClose.TabStop = True
         Me.lnkClose.Text = "Close"
         '
-        'timeClose
+        'timerClose
         '
-        Me.timeClose.Interval = 2000
+        Me.timerClose.Interval = 2000
         '
         'lnkPortions
         '

@@ -55,7 +55,7 @@ Partial Public Class frmMain
         Me.mnuViewServerExplorer = New TD.SandBar.MenuButtonItem
         Me.mnuViewErrors = New TD.SandBar.MenuButtonItem
         Me.mnuViewWarnings = New TD.SandBar.MenuButtonItem
-        Me.MenuItem1 = New TD.SandBar.MenuBarItem
+        Me.mnuFormat = New TD.SandBar.MenuBarItem
         Me.mnuFormatProperNaming = New TD.SandBar.MenuButtonItem
         Me.mnuFormatNamingMicrosoftFormat = New TD.SandBar.MenuButtonItem
         Me.mnuFormatNamingCPlusPlusFormat = New TD.SandBar.MenuButtonItem
@@ -66,7 +66,7 @@ Partial Public Class frmMain
         Me.mnuProjectStop = New TD.SandBar.MenuButtonItem
         Me.mnuProjectPause = New TD.SandBar.MenuButtonItem
         Me.mnuProjectBuild = New TD.SandBar.MenuButtonItem
-        Me.MenuItem8 = New TD.SandBar.MenuButtonItem
+        Me.mnuProjectBuildSolution = New TD.SandBar.MenuButtonItem
         Me.mnuProjectProperties = New TD.SandBar.MenuButtonItem
         Me.mnuDatabase = New TD.SandBar.MenuBarItem
         Me.mnuDatabaseRefresh = New TD.SandBar.MenuButtonItem
@@ -297,7 +297,7 @@ Partial Public Class frmMain
         '
         'mnuMain
         '
-        Me.mnuMain.Buttons.AddRange(New TD.SandBar.ToolbarItemBase() {Me.mnuFile, Me.mnuView, Me.MenuItem1, Me.mnuProject, Me.mnuDatabase, Me.mnuHelp, Me.mnuTable, Me.mnuColumn, Me.conDatabase, Me.cboHelp})
+        Me.mnuMain.Buttons.AddRange(New TD.SandBar.ToolbarItemBase() {Me.mnuFile, Me.mnuView, Me.mnuFormat, Me.mnuProject, Me.mnuDatabase, Me.mnuHelp, Me.mnuTable, Me.mnuColumn, Me.conDatabase, Me.cboHelp})
         Me.mnuMain.FlipLastItem = True
         Me.mnuMain.Guid = New System.Guid("ab2d5d53-e229-457b-876e-7984ea648b35")
         Me.mnuMain.ImageList = Me.imgMenu256
@@ -376,11 +376,11 @@ Partial Public Class frmMain
         Me.mnuViewWarnings.Text = "Warnings"
         Me.mnuViewWarnings.Visible = False
         '
-        'MenuItem1
+        'mnuFormat
         '
-        Me.MenuItem1.Icon = Nothing
-        Me.MenuItem1.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.mnuFormatProperNaming})
-        Me.MenuItem1.Text = "Format"
+        Me.mnuFormat.Icon = Nothing
+        Me.mnuFormat.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.mnuFormatProperNaming})
+        Me.mnuFormat.Text = "Format"
         '
         'mnuFormatProperNaming
         '
@@ -417,7 +417,7 @@ Partial Public Class frmMain
         'mnuProject
         '
         Me.mnuProject.Icon = Nothing
-        Me.mnuProject.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.mnuProjectGenerate, Me.mnuProjectStop, Me.mnuProjectPause, Me.mnuProjectBuild, Me.MenuItem8, Me.mnuProjectProperties})
+        Me.mnuProject.MenuItems.AddRange(New TD.SandBar.MenuButtonItem() {Me.mnuProjectGenerate, Me.mnuProjectStop, Me.mnuProjectPause, Me.mnuProjectBuild, Me.mnuProjectBuildSolution, Me.mnuProjectProperties})
         Me.mnuProject.Text = "&Project"
         '
         'mnuProjectGenerate
@@ -446,13 +446,13 @@ Partial Public Class frmMain
         Me.mnuProjectBuild.Shortcut = System.Windows.Forms.Shortcut.F5
         Me.mnuProjectBuild.Text = "Build Project"
         '
-        'MenuItem8
+        'mnuProjectBuildSolution
         '
-        Me.MenuItem8.Enabled = False
-        Me.MenuItem8.Icon = Nothing
-        Me.MenuItem8.Shortcut = System.Windows.Forms.Shortcut.None
-        Me.MenuItem8.Text = "Build Solution"
-        Me.MenuItem8.Visible = False
+        Me.mnuProjectBuildSolution.Enabled = False
+        Me.mnuProjectBuildSolution.Icon = Nothing
+        Me.mnuProjectBuildSolution.Shortcut = System.Windows.Forms.Shortcut.None
+        Me.mnuProjectBuildSolution.Text = "Build Solution"
+        Me.mnuProjectBuildSolution.Visible = False
         '
         'mnuProjectProperties
         '

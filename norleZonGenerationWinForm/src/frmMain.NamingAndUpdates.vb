@@ -231,7 +231,7 @@ Partial Public Class frmMain
         If Not SettingUpTree Then
             ' Column nodes, whose Tag is neither a Table nor a String, can be checked only while a
             ' table check is cascading, so columns follow their table.
-            If Not UnCheckingColumns And Not e.Node.Tag.GetType Is GetType(Table) And Not e.Node.Tag.GetType Is GetType(String) Then
+            If Not CheckingColumns And Not e.Node.Tag.GetType Is GetType(Table) And Not e.Node.Tag.GetType Is GetType(String) Then
                 e.Cancel = True
             ElseIf Not e.Node.Tag.GetType Is GetType(Table) And Not e.Node.Tag.GetType Is GetType(String) Then
                 e.Cancel = False
@@ -247,7 +247,7 @@ Partial Public Class frmMain
                 CType(e.Node.Tag, Table).IsChanged = True
                 ' Opens the gate for the column branch while this table's columns are set, then
                 ' closes it.
-                UnCheckingColumns = True
+                CheckingColumns = True
                 For Each T As TreeNode In e.Node.Nodes
                     T.Checked = CType(e.Node.Tag, Table).Create
                 Next
@@ -259,7 +259,7 @@ Partial Public Class frmMain
                         CType(page.Controls(0), TableProperties).chkGenerateObjects.Checked = CType(e.Node.Tag, Table).Create
                     End If
                 Next
-                UnCheckingColumns = False
+                CheckingColumns = False
             End If
         End If
     End Sub

@@ -10,10 +10,10 @@ Partial Public Class frmMain
     Friend WithEvents mnuFileSave As TD.SandBar.MenuButtonItem
     Friend WithEvents mnuFileSaveAs As TD.SandBar.MenuButtonItem
     Friend WithEvents mnuFileExit As TD.SandBar.MenuButtonItem
-    Friend WithEvents MenuItem1 As TD.SandBar.MenuBarItem
+    Friend WithEvents mnuFormat As TD.SandBar.MenuBarItem
     Friend WithEvents mnuFormatProperNaming As TD.SandBar.MenuButtonItem
     Friend WithEvents mnuDatabase As TD.SandBar.MenuBarItem
-    Friend WithEvents MenuItem8 As TD.SandBar.MenuButtonItem
+    Friend WithEvents mnuProjectBuildSolution As TD.SandBar.MenuButtonItem
     Friend WithEvents mnuHelp As TD.SandBar.MenuBarItem
     Friend WithEvents mnuHelpHelp As TD.SandBar.MenuButtonItem
     Friend WithEvents mnuHelpProblem As TD.SandBar.MenuButtonItem

@@ -40,7 +40,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private SettingUpTree As Boolean = True
     Private components As System.ComponentModel.IContainer
-    Private UnCheckingColumns As Boolean = False
+    Private CheckingColumns As Boolean = False
 
     ''' <summary>
     ''' Windows Forms needs a single-threaded apartment for COM-based features such as common
