@@ -71,9 +71,6 @@ Partial Public Class frmMain
         Dim tableTreeNode As TreeNode
         Dim bFoundSelectedView As Boolean
         Dim bFoundSelectedTable As Boolean
-        Dim bIsChild As Boolean
-        Dim ParentName As String
-        Dim ParentIndex As String
         Dim table As Table
         Dim column As Column
 
@@ -102,8 +99,6 @@ Partial Public Class frmMain
         bFoundSelectedTable = False
 
         For Each table In frmProjectView.CurrentProject.Database.Tables
-            bIsChild = False
-
             tableTreeNode = New TreeNode(table.Name, 1, 1)
             tableTreeNode.Tag = table
             tableTreeNode.Checked = table.Create
@@ -130,8 +125,6 @@ Partial Public Class frmMain
                 frmProjectView.CurrentProject.UpdatedOn < #1/1/1900# Or _
                 table.CollectionName = "" Or _
                 table.ClassName = "" Then
-                ParentName = ""
-                ParentIndex = ""
                 table.ClassName = Me.OriginalName(table.Name, False)
                 table.CollectionName = Me.OriginalName(table.Name, True)
             End If
