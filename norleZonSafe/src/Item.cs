@@ -403,10 +403,9 @@ namespace norleZo.nSafe
 
 		internal void Fill(SourceSafeTypeLib.IVSSItems items)
 		{
-			Item i;
 			foreach(SourceSafeTypeLib.VSSItem item in items)
 			{
-				i = new Item();
+				Item i = new Item();
 				i.Fill(item);
 				base.Add(i);
 			}
