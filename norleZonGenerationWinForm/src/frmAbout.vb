@@ -32,7 +32,7 @@ Public Class frmAbout
         Me.Dispose()
     End Sub
 
-    Private Sub timeClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerClose.Tick
+    Private Sub timerClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerClose.Tick
 
     End Sub
 
